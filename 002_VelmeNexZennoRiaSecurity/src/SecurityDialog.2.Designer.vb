@@ -1,0 +1,49 @@
+Partial Class SecurityDialog
+    Inherits UI.Windows.Forms.StandardForm
+
+    Friend WithEvents ghMain As ZennoRia.UI.Windows.Forms.GradientFormHeader
+    Friend WithEvents ToolStripPanelBottom As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ToolStripPanelTop As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ToolStripPanelRight As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ToolStripPanelLeft As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ContentPanel As System.Windows.Forms.ToolStripContentPanel
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents splMain As System.Windows.Forms.SplitContainer
+    Friend WithEvents tvType As System.Windows.Forms.TreeView
+    Friend WithEvents lvDetail As ZennoRia.UI.Windows.Forms.ListView
+    Friend WithEvents imgListMain As System.Windows.Forms.ImageList
+    Friend WithEvents Users As ZennoRia.Security.BusinessObjects.SFSUsersBO
+    Friend WithEvents Roles As ZennoRia.Security.BusinessObjects.SFSRolesBO
+    Friend WithEvents tsMain As ZennoRia.UI.Windows.Forms.ThemedToolStrip
+    Friend WithEvents tsMain_UsersAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lvDetail_Col1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lvDetail_Col2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents tsMain_UsersSep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblUser As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents tsMain_UsersEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsMain_UsersFilter As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmType As ZennoRia.UI.Windows.Forms.ThemedContextMenuStrip
+    Friend WithEvents cmType_UserAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmType_UserEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmType_RoleAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsMain_RolesLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents tsMain_RolesAdd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsMain_RolesEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsMain_RolesDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmType_RoleEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmType_RoleDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsMain_UsersLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents cmUsers As ZennoRia.UI.Windows.Forms.ThemedContextMenuStrip
+    Friend WithEvents cmUsers_UserFilter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmUsers_UserAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmUsers_UserEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmType_UserFilter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmRoles As ZennoRia.UI.Windows.Forms.ThemedContextMenuStrip
+    Friend WithEvents cmRoles_Add As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmRoles_Edit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmRoles_Delete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmType_UsersSep As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Permissions As ZennoRia.Security.BusinessObjects.SFSPermissionsBO
+    Friend WithEvents tsMain_UsersSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmPermissions As ZennoRia.UI.Windows.Forms.ThemedContextMenuStrip
+End Class

@@ -1,0 +1,57 @@
+Partial Class SecurityDialog
+    Inherits VelmeNex.ZennoRia.UI.Windows.Forms.StandardForm
+
+    Friend WithEvents tsMain_RestrictionLabel As ToolStripLabel
+    Friend WithEvents tsMain_RestrictionAdd As ToolStripButton
+    Friend WithEvents tsMain_RestrictionEdit As ToolStripButton
+    Friend WithEvents tsMain_RestrictionDelete As ToolStripButton
+    Friend WithEvents cmType_RestrictionDelete As ToolStripMenuItem
+    Friend WithEvents cmRestrictions As UI.Windows.Forms.ThemedContextMenuStrip
+    Friend WithEvents cmRestrictions_Add As ToolStripMenuItem
+    Friend WithEvents cmRestrictions_Edit As ToolStripMenuItem
+    Friend WithEvents cmRestrictions_Delete As ToolStripMenuItem
+    Friend WithEvents cmRestrictions_Copy As ToolStripMenuItem
+    Friend WithEvents splRestrictions As SplitContainer
+    Friend WithEvents grpRestrictionRoles As UI.Windows.Forms.ThemedGroupBox
+    Friend WithEvents tvRestrictionRoles As TreeView
+    Friend WithEvents ssRestrictionRoles As UI.Windows.Forms.ThemedStatusStrip
+    Friend WithEvents ssRestrictionRoles_Label1 As ToolStripStatusLabel
+    Friend WithEvents ssRestrictionRoles_Count As ToolStripStatusLabel
+    Friend WithEvents grpRestrictionUsers As UI.Windows.Forms.ThemedGroupBox
+    Friend WithEvents tvRestrictionUsers As TreeView
+    Friend WithEvents ssRestrictionUsers As UI.Windows.Forms.ThemedStatusStrip
+    Friend WithEvents ssRestrictionUsers_Label1 As ToolStripStatusLabel
+    Friend WithEvents ssRestrictionUsers_Count As ToolStripStatusLabel
+    Friend WithEvents grpRestriction As UI.Windows.Forms.ThemedGroupBox
+    Friend WithEvents Label7 As UI.Windows.Forms.Label
+    Friend WithEvents cboWorkstation As UI.Windows.Forms.ComboBox
+    Friend WithEvents picContext As PictureBox
+    Friend WithEvents gfhDetail As UI.Windows.Forms.GradientFormHeader
+    Friend WithEvents ThemedGroupBox2 As UI.Windows.Forms.ThemedGroupBox
+    Friend WithEvents TimeSpanEditor2 As TimeSpanEditor
+    Friend WithEvents Label10 As UI.Windows.Forms.Label
+    Friend WithEvents TimeSpanEditor4 As TimeSpanEditor
+    Friend WithEvents Label11 As UI.Windows.Forms.Label
+    Friend WithEvents ThemedGroupBox3 As UI.Windows.Forms.ThemedGroupBox
+    Friend WithEvents Label3 As UI.Windows.Forms.Label
+    Friend WithEvents Label5 As UI.Windows.Forms.Label
+    Friend WithEvents TimeSpanEditor3 As TimeSpanEditor
+    Friend WithEvents NumericUpDown3 As UI.Windows.Forms.NumericUpDown
+    Friend WithEvents pmRightPanels As UI.Windows.Forms.PanelManager
+    Friend WithEvents pnlRole As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents pnlPreferences As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents pnlUser As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents pnlList As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents pnlInvalidUser As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents pnlPermission As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents pnlRestriction As UI.Windows.Forms.PanelManagerPage
+    Friend WithEvents Label8 As UI.Windows.Forms.Label
+    Friend WithEvents cmdRolePermsExpand As PictureBox
+    Friend WithEvents cmdRolePermsCollapse As PictureBox
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents cmdUserPermsCollapse As PictureBox
+    Friend WithEvents cmdUserPermsExpand As PictureBox
+    Friend WithEvents cmdPermUsersCollapse As PictureBox
+    Friend WithEvents cmdPermUsersExpand As PictureBox
+    Friend WithEvents ThemedGroupBox5 As UI.Windows.Forms.ThemedGroupBox
+End Class
