@@ -1,0 +1,16 @@
+#!/usr/bin/env bash
+# bash build.sh              builds everything and runs all tests
+# bash build.sh example ...  builds, then starts the example (arguments are handed on)
+set -euo pipefail
+cd "$(dirname "$0")"
+dotnet build Security.slnx -c Release -nologo -v quiet
+# Forms need a display: use the one there is, else a virtual one.
+run() { if [ -n "${DISPLAY:-}" ]; then mono "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$@"; fi; }
+case "${1:-test}" in
+  test)
+    packages=$(dotnet msbuild tests/Tests.vbproj -getProperty:NuGetPackageRoot)
+    run "${packages%/}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Release/VelmeNex.Tests.dll ;;
+  example)
+    shift; run example/bin/Release/Example.exe "$@" ;;
+  *) echo "usage: bash build.sh [test | example [arguments]]" >&2; exit 2 ;;
+esac
