@@ -458,7 +458,7 @@ Public Class Login
 
                 If (rc = LoginResult.Success OrElse rc = LoginResult.UserLoginWithAdminPassword) AndAlso
                    Not String.IsNullOrEmpty(LoginSecurityKey) AndAlso
-                   LoggedInUser.CreateNew(users).GetPermission(LoginSecurityKey).Action <> PermissionAction.Allowed Then
+                   LoggedInUser.CreateNew(users).GetPermission(LoginSecurityKey).Action <> PermissionAction.Granted Then
                     rc = LoginResult.LoginPermissionDenied
                 End If
             End If

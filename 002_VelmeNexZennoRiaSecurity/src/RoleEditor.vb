@@ -130,7 +130,7 @@ Public Class RoleEditor
 		RolesXPermissionsBO.rp_rl_pk = RolesBO.rl_pk
 		RolesXPermissionsBO.rp_pm_pk = ItemPk
 		' A newly checked permission always starts as Grant.
-		RolesXPermissionsBO.rp_Action = PermissionAction.Grant
+		RolesXPermissionsBO.rp_Action = PermissionAction.Granted
 
 	End Sub
 
@@ -539,7 +539,7 @@ Public Class RoleEditor
 							Node.ImageKey = "Blocked"
 							Node.SelectedImageKey = "Blocked"
 
-						Case PermissionAction.Grant
+						Case PermissionAction.Granted
 							Node.ImageKey = "Granted"
 							Node.SelectedImageKey = "Granted"
 
@@ -745,7 +745,7 @@ Public Class RoleEditor
 					DeleteRolesXPermissons(CInt(e.Node.Tag))
 					' The action is ignored for an unchecked node; the icon reverts to the
 					' plain "Permission" image.
-					SetNodeIcon(e.Node, PermissionAction.Grant)
+					SetNodeIcon(e.Node, PermissionAction.Granted)
 
 				Case Checked
 					AddRolesXPermissions(CInt(e.Node.Tag))

@@ -124,7 +124,7 @@ Partial Public Class SecurityDialog
         ' An ItemPK of -1 asks for a new permission, and the current category is passed so the
         ' editor starts in the category the user is in.
         Dim frmPermission As IPermissionForm = Me.CreatePermissionForm(_ProjectPK, -1, _CurrentSecurityItem.Category, False)
-        If DirectCast(frmPermission, Form).ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If DirectCast(frmPermission, Form).ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' This keeps the selected node's type but takes the category from the saved record.
             ' The reload then finds the permission even if its category changed.
             _CurrentSecurityItem = New SecurityItem(CType(tvType.SelectedNode.Tag, SecurityItem).ItemType, frmPermission.PermissionsBO.pm_pk, frmPermission.PermissionsBO.pm_Category)
@@ -142,7 +142,7 @@ Partial Public Class SecurityDialog
     Private Sub AddRestriction()
 
         Using frmRestriction As New RestrictionEditor(_ProjectPK, -1)
-            If frmRestriction.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frmRestriction.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 _CurrentSecurityItem = New SecurityItem(CType(tvType.SelectedNode.Tag, SecurityItem).ItemType, frmRestriction.Restrictions.rs_pk)
                 LoadTreeView()
                 Me.lvDetail_SetSelected(frmRestriction.Restrictions.rs_pk)
@@ -154,7 +154,7 @@ Partial Public Class SecurityDialog
 
     Private Sub AddRole()
         Dim frmRole As New RoleEditor(_ProjectPK, -1)
-        If frmRole.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frmRole.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             _CurrentSecurityItem = New SecurityItem(CType(tvType.SelectedNode.Tag, SecurityItem).ItemType, frmRole.RolesBO.rl_pk)
             LoadTreeView()
             Me.lvDetail_SetSelected(frmRole.RolesBO.rl_pk)
@@ -167,7 +167,7 @@ Partial Public Class SecurityDialog
     Private Sub AddUser()
 
         Dim frmUser As New UserEditor(_ProjectPK, -1)
-        If frmUser.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frmUser.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             _CurrentSecurityItem = New SecurityItem(CType(tvType.SelectedNode.Tag, SecurityItem).ItemType, frmUser.UsersBO.us_pk)
             ' In verbose mode the audit event also carries the user's roles and allow and deny
             ' lists. Otherwise only the name, key and username are sent.
@@ -203,21 +203,21 @@ Partial Public Class SecurityDialog
 
         Select Case CType(Perm.Item(ModifierType & "p_Action"), PermissionAction)
 
-            Case PermissionAction.Block
+            Case PermissionAction.Blocked
                 currenSecurityItem.ImageKey = "Blocked"
                 currenSecurityItem.SelectedImageKey = "Blocked"
 
-                If CType(Perm.Item(ModifierType & "p_Action"), PermissionAction) = PermissionAction.Block Then
+                If CType(Perm.Item(ModifierType & "p_Action"), PermissionAction) = PermissionAction.Blocked Then
                     sb.Append(RetrieveTextValue(("SFSTLabel  - Blocked Msg or Key:")) & " '")
                     sb.Append(CStr(Perm.Item("pm_BlockedMsgOrKey")))
                     sb.AppendLine("'")
                 End If
 
-            Case PermissionAction.Grant
+            Case PermissionAction.Granted
                 currenSecurityItem.ImageKey = "Granted"
                 currenSecurityItem.SelectedImageKey = "Granted"
 
-            Case PermissionAction.Read
+            Case PermissionAction.ReadOnly
                 currenSecurityItem.ImageKey = "ReadOnly"
                 currenSecurityItem.SelectedImageKey = "ReadOnly"
 
@@ -332,7 +332,7 @@ Partial Public Class SecurityDialog
         ' With IsCopy True, the current permission's key is the source, and saving creates a new
         ' record.
         Dim frmPermEdit As IPermissionForm = Me.CreatePermissionForm(_ProjectPK, _CurrentSecurityItem.pkValue, _CurrentSecurityItem.Category, True)
-        If DirectCast(frmPermEdit, Form).ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If DirectCast(frmPermEdit, Form).ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             _CurrentSecurityItem = New SecurityItem(CType(Me.tvType.SelectedNode.Tag, SecurityItem).ItemType, frmPermEdit.PermissionsBO.pm_pk, frmPermEdit.PermissionsBO.pm_Category)
             LoadTreeView()
             lvDetail_SetSelected(frmPermEdit.PermissionsBO.pm_pk)
@@ -354,7 +354,7 @@ Partial Public Class SecurityDialog
     Private Sub CopyRestriction()
 
         Using frmRestriction As New RestrictionEditor(_ProjectPK, _CurrentSecurityItem.pkValue, True)
-            If frmRestriction.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frmRestriction.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 _CurrentSecurityItem = New SecurityItem(CType(tvType.SelectedNode.Tag, SecurityItem).ItemType, frmRestriction.Restrictions.rs_pk)
                 LoadTreeView()
                 Me.lvDetail_SetSelected(frmRestriction.Restrictions.rs_pk)
@@ -370,9 +370,9 @@ Partial Public Class SecurityDialog
         ' The selected node's text is given as the source name. The second editor receives both
         ' the current role and the role picked in the copy dialog.
         Using frmRoleCopyDialog As New RoleCopyDialog(_ProjectPK, tvType.SelectedNode.Text)
-            If frmRoleCopyDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frmRoleCopyDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Using frmRole As New RoleEditor(_ProjectPK, _CurrentSecurityItem.pkValue, frmRoleCopyDialog.SelectedRolePK, True)
-                    If frmRole.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    If frmRole.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                         _CurrentSecurityItem = New SecurityItem(NodeType.UsersChild, frmRole.RolePK)
                         ' The detail list is requeried for the new role before the tree is
                         ' rebuilt.
@@ -390,9 +390,9 @@ Partial Public Class SecurityDialog
     Private Sub CopyUser()
 
         Using frmUserCopy As New UserCopyDialog(_ProjectPK, tvType.SelectedNode.Text)
-            If frmUserCopy.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frmUserCopy.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Using frmUser As New UserEditor(_ProjectPK, _CurrentSecurityItem.pkValue, frmUserCopy.SelectedUserPK, True)
-                    If frmUser.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    If frmUser.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                         _CurrentSecurityItem = New SecurityItem(NodeType.UsersChild, frmUser.UserPK)
                         lvDetail_Requery(frmUser.UserPK)
                         LoadTreeView()
@@ -620,7 +620,7 @@ Partial Public Class SecurityDialog
         ' No category is passed here. The category is read back from the saved record afterwards,
         ' so a changed category is picked up.
         Dim frmPermEdit As IPermissionForm = Me.CreatePermissionForm(_ProjectPK, _CurrentSecurityItem.pkValue, Nothing, False)
-        If DirectCast(frmPermEdit, Form).ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If DirectCast(frmPermEdit, Form).ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             _CurrentSecurityItem = New SecurityItem(CType(Me.tvType.SelectedNode.Tag, SecurityItem).ItemType, frmPermEdit.PermissionsBO.pm_pk, frmPermEdit.PermissionsBO.pm_Category)
             LoadTreeView()
             lvDetail_SetSelected(frmPermEdit.PermissionsBO.pm_pk)
@@ -634,7 +634,7 @@ Partial Public Class SecurityDialog
     Private Sub EditRestriction()
 
         Using frmRestriction As New RestrictionEditor(_ProjectPK, _CurrentSecurityItem.pkValue)
-            If frmRestriction.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frmRestriction.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 _CurrentSecurityItem = New SecurityItem(CType(tvType.SelectedNode.Tag, SecurityItem).ItemType, frmRestriction.Restrictions.rs_pk)
                 LoadTreeView()
                 Me.lvDetail_SetSelected(frmRestriction.Restrictions.rs_pk)
@@ -647,7 +647,7 @@ Partial Public Class SecurityDialog
 
     Private Sub EditRole()
         Dim frmRole As New RoleEditor(_ProjectPK, _CurrentSecurityItem.pkValue)
-        If frmRole.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frmRole.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             _CurrentSecurityItem = New SecurityItem(CType(Me.tvType.SelectedNode.Tag, SecurityItem).ItemType, frmRole.RolesBO.rl_pk)
             LoadTreeView()
             lvDetail_SetSelected(frmRole.RolesBO.rl_pk)

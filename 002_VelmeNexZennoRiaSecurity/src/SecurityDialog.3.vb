@@ -3,7 +3,6 @@ Imports VelmeNex.ZennoRia.Data
 Imports VelmeNex.ZennoRia.Configuration
 Imports VelmeNex.ZennoRia.UI
 Imports VelmeNex.ZennoRia.UI.Windows.Forms
-Imports VelmeNex.ZennoRia.Security.Windows.Forms
 Imports VelmeNex.ZennoRia.Security.BusinessObjects
 
 Partial Public Class SecurityDialog
@@ -101,7 +100,7 @@ Partial Public Class SecurityDialog
 					' Each role row carries its rp_Action for this permission. Values other
 					' than the three known actions are not counted.
 					Select Case CType(RolesBO("rp_Action"), PermissionAction)
-						Case PermissionAction.Denied
+						Case PermissionAction.Blocked
 							_Count2 += 1
 						Case PermissionAction.Granted
 							_Count1 += 1
@@ -134,7 +133,7 @@ Partial Public Class SecurityDialog
 				ChildNode = CreatePermissionNode(GetLocalizationText(PermissionsBO.pm_Key, PermissionsBO.pm_Key), PermissionsBO, False)
 
 				Select Case CType(PermissionsBO("rp_Action"), PermissionAction)
-					Case PermissionAction.Denied
+					Case PermissionAction.Blocked
 						_Count2 += 1
 					Case PermissionAction.Granted
 						_Count1 += 1
@@ -314,7 +313,7 @@ Partial Public Class SecurityDialog
 					'Add the permission
 					PM = New TreeNode(PermissionsBO.pm_Key)
 					Select Case CType(PermissionsBO("rp_Action"), PermissionAction)
-						Case PermissionAction.Denied
+						Case PermissionAction.Blocked
 							PM.ImageKey = "Blocked"
 						Case PermissionAction.Granted
 							PM.ImageKey = "Granted"
@@ -407,7 +406,7 @@ Partial Public Class SecurityDialog
 					'Add the permission
 					PM = New TreeNode(CStr(PermissionsBO("pm_Key")))
 					Select Case CType(PermissionsBO("up_Action"), PermissionAction)
-						Case PermissionAction.Denied
+						Case PermissionAction.Blocked
 							PM.ImageKey = "Blocked"
 						Case PermissionAction.Granted
 							PM.ImageKey = "Granted"

@@ -429,9 +429,9 @@ Partial Class SecurityDialog
         Dim cLINE_BREAK_PATTERN As String = "(\r\n)+"
 
         If (Shorten = True) Then
-            Return Text.RegularExpressions.Regex.Replace(Input, cLINE_BREAK_PATTERN, vbNewLine)
+            Return System.Text.RegularExpressions.Regex.Replace(Input, cLINE_BREAK_PATTERN, vbNewLine)
         Else
-            Return Text.RegularExpressions.Regex.Replace(Input, cLINE_BREAK_PATTERN, " / ")
+            Return System.Text.RegularExpressions.Regex.Replace(Input, cLINE_BREAK_PATTERN, " / ")
         End If
 
     End Function

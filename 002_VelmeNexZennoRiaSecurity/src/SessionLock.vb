@@ -354,7 +354,7 @@ Public NotInheritable Class SessionLock
                             bf.RefreshBusinessObjects()
 
                             'Lock the form
-                            If SecurityBasics.CurrentUser.GetPermission(bf.ViewSecurityKey).Action <> PermissionAction.Full Then
+                            If SecurityBasics.CurrentUser.GetPermission(bf.ViewSecurityKey).Action <> PermissionAction.Granted Then
                                 ' Any action other than Full locks the form. A form that is not a
                                 ' BaseForm, or whose refresh or permission check throws, is still
                                 ' made visible but is not locked.

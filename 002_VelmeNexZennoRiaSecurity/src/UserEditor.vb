@@ -154,7 +154,7 @@ Public Class UserEditor
         UsersXPermissionsBO.NewRow()
         UsersXPermissionsBO.up_us_pk = UsersBO.us_pk
         UsersXPermissionsBO.up_pm_pk = ItemPk
-        UsersXPermissionsBO.up_Action = PermissionAction.Allow
+        UsersXPermissionsBO.up_Action = PermissionAction.Granted
     End Sub
 
     Private Sub AddUsersXRoles(ItemPk As Integer)
@@ -483,7 +483,7 @@ Public Class UserEditor
                     ' A category uses the full action list, so ReadOnly can reach a permission
                     ' that disallows it. That permission is stored as Block instead.
                     If Permissions.pm_DontAllowReadOnly AndAlso CInt(cboAction.SelectedValue) = PermissionAction.ReadOnly Then
-                        UsersXPermissionsBO.up_Action = PermissionAction.Block
+                        UsersXPermissionsBO.up_Action = PermissionAction.Blocked
                     Else
                         UsersXPermissionsBO.up_Action = CType(CInt(cboAction.SelectedValue), PermissionAction)
                     End If
@@ -540,10 +540,10 @@ Public Class UserEditor
             Node.SelectedImageKey = "Permission"
         Else
             Select Case Action
-                Case PermissionAction.Allow
+                Case PermissionAction.Granted
                     Node.ImageKey = "Granted"
                     Node.SelectedImageKey = "Granted"
-                Case PermissionAction.Block
+                Case PermissionAction.Blocked
                     Node.ImageKey = "Blocked"
                     Node.SelectedImageKey = "Blocked"
                 Case PermissionAction.ReadOnly
@@ -740,7 +740,7 @@ Public Class UserEditor
                 DeleteUsersXPermissions(CInt(e.Node.Tag))
                 ' The action is irrelevant here, since an unchecked node always gets the plain
                 ' icon.
-                SetNodeIcon(e.Node, PermissionAction.Allow)
+                SetNodeIcon(e.Node, PermissionAction.Granted)
             Case Checked
                 AddUsersXPermissions(CInt(e.Node.Tag))
                 ' The row just added is current, so this is its default Allow.

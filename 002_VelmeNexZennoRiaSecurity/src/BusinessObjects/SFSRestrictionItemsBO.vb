@@ -260,7 +260,7 @@ Namespace BusinessObjects
             Me.ri_StartTime = 480
             ' 1020 = 17 × 60, which is 17:00.
             Me.ri_EndTime = 1020
-            Me.ri_Action = PermissionAction.Deny
+            Me.ri_Action = PermissionAction.Blocked
         End Sub
 #End Region
 

@@ -1,0 +1,208 @@
+' Stand-in for the framework's controls in VelmeNex.ZennoRia.UI.Windows.Forms: each is the WinForms
+' control it extends plus the properties the designer files set. Binding to business objects, texts
+' by key and list population are done by the form life cycle (issues 7, 9, 10); until then these
+' properties only hold their values.
+Namespace VelmeNex.ZennoRia.UI.Windows.Forms
+
+    ''' <summary>A control bound to a field of a business object (the members TimeSpanEditor implements).</summary>
+    Public Interface IBusinessBindable
+        Property ControlSourceUpdateMode As System.Windows.Forms.ControlUpdateMode
+        Property DataSourceUpdateMode As System.Windows.Forms.DataSourceUpdateMode
+        Sub ResetBindingUpdateMode()
+        Function ShouldSerializeBindingUpdateMode() As Boolean
+        Property BindingField As String
+        Property BusinessObject As Business.BusinessLayerBase
+        Property BindingProperty As String
+        Property BindingFormat As String
+        Property BindingEditable As Boolean
+    End Interface
+
+    ''' <summary>Marks a business object property for the designer's field list.</summary>
+    <AttributeUsage(AttributeTargets.Property)>
+    Public Class BusinessFieldDisplayInEditorAttribute
+        Inherits Attribute
+    End Class
+
+    Public Class Label
+        Inherits System.Windows.Forms.Label
+        Public Property ParentContainer As ContainerControl
+        Public Property LocalizationKey As String
+        Public Property IgnoreManageReadOnlyState As Boolean
+    End Class
+
+    Public Class LinkLabel
+        Inherits System.Windows.Forms.LinkLabel
+        Public Property ParentContainer As ContainerControl
+        Public Property IgnoreManageReadOnlyState As Boolean
+    End Class
+
+    Public Class Button
+        Inherits System.Windows.Forms.Button
+        Public Property ParentContainer As ContainerControl
+        Public Property LocalizationKey As String
+    End Class
+
+    Public Class Textbox
+        Inherits System.Windows.Forms.TextBox
+        Public Property ParentContainer As ContainerControl
+        Public Property LocalizationKey As String
+        Public Property IgnoreManageReadOnlyState As Boolean
+        Public Property BusinessObjectEvaluated As Boolean
+        Public Property BusinessObject As Business.BusinessLayerBase
+        Public Property BindingField As String
+        Public Property BindingEditable As Boolean
+    End Class
+
+    Public Class CheckBox
+        Inherits System.Windows.Forms.CheckBox
+        Public Property ParentContainer As ContainerControl
+        Public Property LocalizationKey As String
+        Public Property IgnoreManageReadOnlyState As Boolean
+        Public Property BusinessObjectEvaluated As Boolean
+        Public Property BusinessObject As Business.BusinessLayerBase
+        Public Property BindingField As String
+        Public Property BindingEditable As Boolean
+    End Class
+
+    Public Class NumericUpDown
+        Inherits System.Windows.Forms.NumericUpDown
+        Public Property ParentContainer As ContainerControl
+        Public Property IgnoreManageReadOnlyState As Boolean
+        Public Property BusinessObjectEvaluated As Boolean
+        Public Property BusinessObject As Business.BusinessLayerBase
+        Public Property BindingField As String
+        Public Property BindingEditable As Boolean
+    End Class
+
+    Public Class DateTimePicker
+        Inherits System.Windows.Forms.DateTimePicker
+        Public Property ParentContainer As ContainerControl
+        Public Property IgnoreManageReadOnlyState As Boolean
+        Public Property BusinessObjectEvaluated As Boolean
+        Public Property BusinessObject As Business.BusinessLayerBase
+        Public Property BindingField As String
+        Public Property BindingEditable As Boolean
+    End Class
+
+    ''' <summary>A drop-down list that fills itself from an enum (by type name) or a business object.</summary>
+    Public Class ComboBox
+        Inherits System.Windows.Forms.ComboBox
+
+        Public Event ParentFormLoading()
+        Public Event ListPopulating(ByVal e As UI.ListPopulatingEventArgs)
+
+        Public Property ParentContainer As ContainerControl
+        Public Property IgnoreManageReadOnlyState As Boolean
+        Public Property BusinessObjectEvaluated As Boolean
+        Public Property PopulationType As UI.ListPopulationType
+        Public Property PopulationEnumName As String
+        Public Property EnumSeparatePascalCase As Boolean
+        Public Property PopulationDataSourceSettings As UI.ListPopulationSettings
+        ''' <summary>An extra first item, e.g. "(none)" with value 0.</summary>
+        Public ReadOnly Property TopMostItem As New ComboBoxTopMostItem
+    End Class
+
+    Public Class ComboBoxTopMostItem
+        Public Property TopMostDescription As String
+        Public Property TopMostValue As String
+    End Class
+
+    ''' <summary>A list that fills itself from a business object, one item a row.</summary>
+    Public Class ListView
+        Inherits System.Windows.Forms.ListView
+
+        Public Event ListPopulating(ByVal e As UI.ListPopulatingEventArgs)
+        Public Event RowPopulating(ByVal e As RowPopulatingEventArgs)
+
+        Public Property ParentContainer As ContainerControl
+        Public Property PopulationDataSourceSettings As UI.ListViewPopulationSettings
+        Public Property PopulateOnFormLoad As UI.PopulateOnLoadOptions
+
+        ''' <summary>Calls the settings' fill method with these arguments and fills the items again.</summary>
+        Public Sub Requery(ByVal ParamArray Args() As Object)
+            Throw New NotImplementedException("ListView.Requery: populating the list from a business object is issue 9.")
+        End Sub
+    End Class
+
+    ''' <summary>One row being added to a ListView: its business object (positioned on the row), image and column texts.</summary>
+    Public Class RowPopulatingEventArgs
+        Inherits EventArgs
+
+        Public Sub New(ByVal BusinessObject As Business.BusinessLayer, ByVal Values As RowPopulatingValues)
+            Me.BusinessObject = BusinessObject
+            Me.Values = Values
+        End Sub
+
+        Public ReadOnly Property BusinessObject As Business.BusinessLayer
+        Public ReadOnly Property Values As RowPopulatingValues
+        Public Property ImageKey As String
+    End Class
+
+    Public Class RowPopulatingValues
+        Inherits List(Of RowPopulatingValue)
+
+        ''' <summary>The value of a list column (0 is the first column).</summary>
+        Public Function ItemByColumnIndex(ByVal ColumnIndex As Integer) As RowPopulatingValue
+            Return Me(ColumnIndex)
+        End Function
+    End Class
+
+    Public Class RowPopulatingValue
+        Public Property DisplayValue As String
+    End Class
+
+    ''' <summary>A tree with three-state check boxes: StateImageIndex 0 unchecked, 1 checked, 2 partly checked.</summary>
+    Public Class CheckedTreeView
+        Inherits System.Windows.Forms.TreeView
+
+        ''' <summary>Raised for each node whose state changed, cascaded nodes included.</summary>
+        Public Event NodeStateChanged(ByVal sender As Object, ByVal e As TreeNodeEventArgs)
+        ''' <summary>Raised once when a change and its cascade are done.</summary>
+        Public Event NodeStateChangingDone(ByVal sender As Object, ByVal e As EventArgs)
+
+        Public Sub SetNodeState(ByVal Node As TreeNode, ByVal Checked As Boolean)
+            Throw New NotImplementedException("CheckedTreeView.SetNodeState: the check states and their cascade are issue 10.")
+        End Sub
+    End Class
+
+    Public Class TreeNodeEventArgs
+        Inherits EventArgs
+
+        Public Sub New(ByVal Node As TreeNode)
+            Me.Node = Node
+        End Sub
+
+        Public ReadOnly Property Node As TreeNode
+    End Class
+
+    Public Class TabControl
+        Inherits System.Windows.Forms.TabControl
+        Public Property ParentContainer As ContainerControl
+    End Class
+
+    Public Class TabPage
+        Inherits System.Windows.Forms.TabPage
+        Public Property ParentContainer As ContainerControl
+    End Class
+
+    ''' <summary>A user control the designer initializes through ISupportInitialize.</summary>
+    Public Class UserControl
+        Inherits System.Windows.Forms.UserControl
+        Implements ISupportInitialize
+
+        Public Property ParentContainer As ContainerControl
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            SuspendLayout()
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            ResumeLayout()
+        End Sub
+    End Class
+
+    Public Class FocusableConstrainedMessageControl
+        Inherits System.Windows.Forms.UserControl
+    End Class
+
+End Namespace
