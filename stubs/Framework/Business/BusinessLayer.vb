@@ -3,7 +3,6 @@
 ' filter, sort and current-row position, navigation, broken rules. Database access, saving and the
 ' editing life cycle are declared with the signatures the business objects use and throw until
 ' issue 5 implements them on SQLite.
-Imports Microsoft.Data.SqlClient
 
 Namespace VelmeNex.ZennoRia.Business
 

@@ -1,6 +1,5 @@
 ' Stand-in for the framework's VelmeNex.ZennoRia.Data namespace: the registry of data sources, the
 ' concurrency and save results enums and the formatting helper the business objects use.
-Imports Microsoft.Data.SqlClient
 
 Namespace VelmeNex.ZennoRia.Data
 

@@ -1,7 +1,6 @@
 ' Stand-in for the framework's themed containers and decorations in VelmeNex.ZennoRia.UI.Windows.Forms:
 ' group box, panel, form header, strips, detail window, panel manager, and the application theme.
 ' Theme colours are kept as set; the controls draw their content plainly.
-Imports System.Drawing.Drawing2D
 
 Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
