@@ -1006,7 +1006,7 @@ Public NotInheritable Class ActivationClient
         End Property
 
         Public Overloads Function Equals(ByVal OtherItem As ActivatableItem) As Boolean
-
+            Return OtherItem IsNot Nothing AndAlso _Name = OtherItem.Name AndAlso _Description = OtherItem.Description AndAlso _IsSite = OtherItem.IsSite AndAlso _PrimaryKey = OtherItem.PrimaryKey
         End Function
 
         Public Overrides Function Equals(ByVal OtherItem As Object) As Boolean
