@@ -6,8 +6,7 @@ Module Program
 
     Function Main(ByVal args() As String) As Integer
         If args.Contains("--licensing") Then
-            Console.WriteLine("Licensing mode: the licensing library does not build yet.")
-            Return 0
+            Return LicensingMode.Run()
         End If
         ' Until the security module builds whole, show how a permission with a restriction window decides.
         Dim perm As New Permission(PermissionInfo.GrantedInfo, {New PermissionContext(New PermissionInfo(PermissionAction.Blocked), DaysOfWeek.Saturday Or DaysOfWeek.Sunday, TimeSpan.Zero, New TimeSpan(23, 59, 0), "*")})
