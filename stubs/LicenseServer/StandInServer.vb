@@ -37,28 +37,32 @@ Public NotInheritable Class StandInServer
 
     Private Shared Sub Serve(ByVal Client As TcpClient)
         Using Client
-            Dim stream As NetworkStream = Client.GetStream()
-            Dim head As String = ReadHead(stream)
-            If head Is Nothing Then Return 'a bare port check
-            Dim lines As String() = head.Split({vbCrLf}, StringSplitOptions.None)
-            Dim path As String = lines(0).Split(" "c)(1)
-            Dim length As Integer = 0
-            For Each line As String In lines
-                Dim pair As String() = line.Split({":"c}, 2)
-                If pair(0).Equals("Content-Length", StringComparison.OrdinalIgnoreCase) Then length = CInt(pair(1).Trim())
-                If pair(0).Equals("Expect", StringComparison.OrdinalIgnoreCase) Then Send(stream, "HTTP/1.1 100 Continue" & vbCrLf & vbCrLf)
-            Next
-            Dim body(length - 1) As Byte
-            Dim read As Integer = 0
-            While read < length
-                Dim count As Integer = stream.Read(body, read, length - read)
-                If count = 0 Then Return
-                read += count
-            End While
-            Dim reply As Byte() = Answer(path.Substring(path.LastIndexOf("/"c) + 1).ToLowerInvariant(), body)
-            Send(stream, If(reply Is Nothing, "HTTP/1.1 404 Not Found", "HTTP/1.1 200 OK") & vbCrLf &
-                 "Content-Length: " & If(reply Is Nothing, 0, reply.Length) & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
-            If reply IsNot Nothing Then stream.Write(reply, 0, reply.Length)
+            Try
+                Dim stream As NetworkStream = Client.GetStream()
+                Dim head As String = ReadHead(stream)
+                If head Is Nothing Then Return 'a bare port check
+                Dim lines As String() = head.Split({vbCrLf}, StringSplitOptions.None)
+                Dim path As String = lines(0).Split(" "c)(1)
+                Dim length As Integer = 0
+                For Each line As String In lines
+                    Dim pair As String() = line.Split({":"c}, 2)
+                    If pair(0).Equals("Content-Length", StringComparison.OrdinalIgnoreCase) Then length = CInt(pair(1).Trim())
+                    If pair(0).Equals("Expect", StringComparison.OrdinalIgnoreCase) Then Send(stream, "HTTP/1.1 100 Continue" & vbCrLf & vbCrLf)
+                Next
+                Dim body(length - 1) As Byte
+                Dim read As Integer = 0
+                While read < length
+                    Dim count As Integer = stream.Read(body, read, length - read)
+                    If count = 0 Then Return
+                    read += count
+                End While
+                Dim reply As Byte() = Answer(path.Substring(path.LastIndexOf("/"c) + 1).ToLowerInvariant(), body)
+                Send(stream, If(reply Is Nothing, "HTTP/1.1 404 Not Found", "HTTP/1.1 200 OK") & vbCrLf &
+                     "Content-Length: " & If(reply Is Nothing, 0, reply.Length) & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                If reply IsNot Nothing Then stream.Write(reply, 0, reply.Length)
+            Catch ex As IOException
+                'the client went away
+            End Try
         End Using
     End Sub
 
