@@ -34,8 +34,8 @@ Public NotInheritable Class SessionLock
     Private Shared _MouseLocation As New Point(0, 0)
     ''' <summary>
     ''' Application.OpenForms locks on this private object internally, so holding it keeps the
-    ''' collection from changing while it is copied. If the field is not found, GetField returns
-    ''' Nothing and the type fails to initialize.
+    ''' collection from changing while it is copied. Where there is no such field (Mono), a lock
+    ''' object of its own is used.
     ''' </summary>
     Private Shared _OpenFormsLock As Object = GetOpenFormsLock()
     Private Shared _AppStart As Date = Date.Now
@@ -140,7 +140,7 @@ Public NotInheritable Class SessionLock
 
     Private Shared Function GetOpenFormsLock() As Object
 
-        Return CType(GetType(FormCollection).GetField("CollectionSyncRoot", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Object)
+        Return If(GetType(FormCollection).GetField("CollectionSyncRoot", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing), New Object)
     End Function
 
     Private Shared Sub HandleAppFormActivated(ByVal sender As Object, ByVal e As EventArgs)
