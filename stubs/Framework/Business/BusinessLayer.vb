@@ -344,16 +344,6 @@ Namespace VelmeNex.ZennoRia.Business
             End Get
         End Property
 
-        ''' <summary>Makes the row with this key current and shows it in the bound controls.</summary>
-        Public Sub NavigateToPrimaryKey(ByVal PrimaryKey As Integer)
-            Throw New NotImplementedException("BusinessLayer.NavigateToPrimaryKey needs the binding of controls to business objects: issue 7.")
-        End Sub
-
-        ''' <summary>Pushes the current values to the bound controls again.</summary>
-        Public Sub Refresh()
-            Throw New NotImplementedException("BusinessLayer.Refresh needs the binding of controls to business objects: issue 7.")
-        End Sub
-
         Protected Overridable Sub OnBeforeDelete(ByVal e As BeforeDeleteEventArgs)
             ' A hook for the business objects; the base has nothing to do before a delete.
         End Sub

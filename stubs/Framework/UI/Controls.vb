@@ -1,7 +1,8 @@
 ' Stand-in for the framework's controls in VelmeNex.ZennoRia.UI.Windows.Forms: each is the WinForms
-' control it extends plus the properties the designer files set. Binding to business objects, texts
-' by key and list population are done by the form life cycle (issues 7, 9, 10); until then these
-' properties only hold their values.
+' control it extends plus the properties the designer files set. StandardForm.OnLoad binds the controls
+' that name a business object and a field (IFieldBound here, IBusinessBindable in the Security project;
+' Business.BusinessLayer does the binding) and lets each control do its part of the load
+' (IParentFormLoading: its text by key, its own ParentFormLoading). List population waits for issues 9 and 10.
 Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     ''' <summary>A control bound to a field of a business object (the members TimeSpanEditor implements).</summary>
@@ -17,6 +18,18 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         Property BindingEditable As Boolean
     End Interface
 
+    ''' <summary>A framework control bound to a field (BindingField) of a business object through one of its properties.</summary>
+    Friend Interface IFieldBound
+        ReadOnly Property BusinessObject As Business.BusinessLayerBase
+        ReadOnly Property BindingField As String
+        ReadOnly Property BindingProperty As String
+    End Interface
+
+    ''' <summary>A framework control's part in the load of its form, before the form's Load handlers run.</summary>
+    Friend Interface IParentFormLoading
+        Sub OnParentFormLoading()
+    End Interface
+
     ''' <summary>Marks a business object property for the designer's field list.</summary>
     <AttributeUsage(AttributeTargets.Property)>
     Public Class BusinessFieldDisplayInEditorAttribute
@@ -25,9 +38,14 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     Public Class Label
         Inherits System.Windows.Forms.Label
+        Implements IParentFormLoading
         Public Property ParentContainer As ContainerControl
         Public Property LocalizationKey As String
         Public Property IgnoreManageReadOnlyState As Boolean
+
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            Text = UI.Localization.Localize(LocalizationKey, Text)
+        End Sub
     End Class
 
     Public Class LinkLabel
@@ -38,55 +56,73 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     Public Class Button
         Inherits System.Windows.Forms.Button
+        Implements IParentFormLoading
         Public Property ParentContainer As ContainerControl
         Public Property LocalizationKey As String
+
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            Text = UI.Localization.Localize(LocalizationKey, Text)
+        End Sub
     End Class
 
     Public Class Textbox
         Inherits System.Windows.Forms.TextBox
+        Implements IFieldBound
         Public Property ParentContainer As ContainerControl
         Public Property LocalizationKey As String
         Public Property IgnoreManageReadOnlyState As Boolean
         Public Property BusinessObjectEvaluated As Boolean
-        Public Property BusinessObject As Business.BusinessLayerBase
-        Public Property BindingField As String
+        Public Property BusinessObject As Business.BusinessLayerBase Implements IFieldBound.BusinessObject
+        Public Property BindingField As String Implements IFieldBound.BindingField
         Public Property BindingEditable As Boolean
+        Private ReadOnly Property BindingProperty As String = "Text" Implements IFieldBound.BindingProperty
     End Class
 
     Public Class CheckBox
         Inherits System.Windows.Forms.CheckBox
+        Implements IFieldBound, IParentFormLoading
         Public Property ParentContainer As ContainerControl
         Public Property LocalizationKey As String
         Public Property IgnoreManageReadOnlyState As Boolean
         Public Property BusinessObjectEvaluated As Boolean
-        Public Property BusinessObject As Business.BusinessLayerBase
-        Public Property BindingField As String
+        Public Property BusinessObject As Business.BusinessLayerBase Implements IFieldBound.BusinessObject
+        Public Property BindingField As String Implements IFieldBound.BindingField
         Public Property BindingEditable As Boolean
+        Private ReadOnly Property BindingProperty As String = "Checked" Implements IFieldBound.BindingProperty
+
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            Text = UI.Localization.Localize(LocalizationKey, Text)
+        End Sub
     End Class
 
     Public Class NumericUpDown
         Inherits System.Windows.Forms.NumericUpDown
+        Implements IFieldBound
         Public Property ParentContainer As ContainerControl
         Public Property IgnoreManageReadOnlyState As Boolean
         Public Property BusinessObjectEvaluated As Boolean
-        Public Property BusinessObject As Business.BusinessLayerBase
-        Public Property BindingField As String
+        Public Property BusinessObject As Business.BusinessLayerBase Implements IFieldBound.BusinessObject
+        Public Property BindingField As String Implements IFieldBound.BindingField
         Public Property BindingEditable As Boolean
+        Private ReadOnly Property BindingProperty As String = "Value" Implements IFieldBound.BindingProperty
     End Class
 
     Public Class DateTimePicker
         Inherits System.Windows.Forms.DateTimePicker
+        Implements IFieldBound
         Public Property ParentContainer As ContainerControl
         Public Property IgnoreManageReadOnlyState As Boolean
         Public Property BusinessObjectEvaluated As Boolean
-        Public Property BusinessObject As Business.BusinessLayerBase
-        Public Property BindingField As String
+        Public Property BusinessObject As Business.BusinessLayerBase Implements IFieldBound.BusinessObject
+        Public Property BindingField As String Implements IFieldBound.BindingField
         Public Property BindingEditable As Boolean
+        Private ReadOnly Property BindingProperty As String = "Value" Implements IFieldBound.BindingProperty
     End Class
 
     ''' <summary>A drop-down list that fills itself from an enum (by type name) or a business object.</summary>
     Public Class ComboBox
         Inherits System.Windows.Forms.ComboBox
+        Implements IParentFormLoading
 
         Public Event ParentFormLoading()
         Public Event ListPopulating(ByVal e As UI.ListPopulatingEventArgs)
@@ -100,6 +136,10 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         Public Property PopulationDataSourceSettings As UI.ListPopulationSettings
         ''' <summary>An extra first item, e.g. "(none)" with value 0.</summary>
         Public ReadOnly Property TopMostItem As New ComboBoxTopMostItem
+
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            RaiseEvent ParentFormLoading()
+        End Sub
     End Class
 
     Public Class ComboBoxTopMostItem

@@ -1,5 +1,6 @@
 ' Stand-in for the framework's form classes VelmeNex.ZennoRia.UI.Windows.Forms.BaseForm and
-' StandardForm, the base of every dialog of the Security project.
+' StandardForm, the base of every dialog of the Security project. A form's business objects are the
+' BusinessLayer components of its designer container (the field "components").
 Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     Public Class BaseForm
@@ -56,19 +57,90 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
             End Get
         End Property
 
-        ''' <summary>Raises ParentFormLoading on the form's business objects and controls, fills the lists
-        ''' and applies the texts of their keys, then the Load handlers run.</summary>
+        ''' <summary>Raises ParentFormLoading on the form's business objects, then each control does its part
+        ''' (text by key, its own ParentFormLoading) and a bound control shows its field; then the Load
+        ''' handlers run.</summary>
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-            Throw New NotImplementedException("StandardForm.OnLoad: the form life cycle (ParentFormLoading, list population, texts by key) is issue 7.")
+            For Each businessObject As Business.BusinessLayer In FormBusinessObjects()
+                businessObject.OnParentFormLoading()
+            Next
+            For Each child As Control In AllControls(Me)
+                Dim businessObject As Business.BusinessLayer = Business.BusinessLayer.BindingOf(child, Nothing, Nothing)
+                If businessObject IsNot Nothing Then
+                    businessObject.AddToListOfBoundControls(child)
+                    businessObject.ShowField(child)
+                End If
+                TryCast(child, IParentFormLoading)?.OnParentFormLoading()
+            Next
+            MyBase.OnLoad(e)
         End Sub
 
-        ''' <summary>Checks the rules and saves the primary business object and its children.</summary>
+        ''' <summary>Saves the primary business object, then its children (ParentBusinessObject); the first
+        ''' one that fails shows its broken rules and stops the save.</summary>
         Public Function Save() As Data.SaveUndoResult
-            Throw New NotImplementedException("StandardForm.Save: the form life cycle (save, broken-rules alert) is issue 7.")
+            ClearErrorProvider()
+            For Each businessObject As Business.BusinessLayer In PrimaryAndChildren()
+                If businessObject.Save() <> Data.SaveUndoResult.Success Then
+                    ShowBrokenRules(businessObject)
+                    Return Data.SaveUndoResult.Failed
+                End If
+            Next
+            Return Data.SaveUndoResult.Success
         End Function
 
+        ''' <summary>Drops the changes of the form's business objects (all of them, or with
+        ''' IncludeInAddNewAndUndo the primary and its children) and shows the restored values.</summary>
         Public Function Undo() As Data.SaveUndoResult
-            Throw New NotImplementedException("StandardForm.Undo: the form life cycle (undo of the form's business objects) is issue 7.")
+            ClearErrorProvider()
+            Dim result As Data.SaveUndoResult = Data.SaveUndoResult.Success
+            For Each businessObject As Business.BusinessLayer In If(IncludeInFormUndoType = Business.IncludeInFormTypeOptions.All, FormBusinessObjects(), PrimaryAndChildren())
+                If businessObject.Undo(Business.BusinessUndoType.AllRows) <> Data.SaveUndoResult.Success Then result = Data.SaveUndoResult.Failed
+                businessObject.Refresh()
+            Next
+            Return result
+        End Function
+
+        ''' <summary>The alert with the first broken rules of a business object, and an error mark at each
+        ''' control bound to a field a rule names.</summary>
+        Private Sub ShowBrokenRules(ByVal BusinessObject As Business.BusinessLayer)
+            Const AlertRows As Integer = 10
+            Dim rules As Business.BrokenRulesCollection = BusinessObject.BrokenRules
+            If rules.Count = 0 Then Return
+            For Each child As Control In AllControls(Me)
+                Dim field As String = Nothing
+                If Business.BusinessLayer.BindingOf(child, field, Nothing) IsNot BusinessObject Then Continue For
+                Dim rule As Business.BrokenRule = rules.FirstOrDefault(Function(r) String.Equals(r.FieldName, field, StringComparison.OrdinalIgnoreCase))
+                If rule IsNot Nothing Then SetErrorProvider(child, rule.Description)
+            Next
+            Dim message As String = Localization.RetrieveTextValue(BrokenRulesAlertTextKey) & ControlChars.NewLine & ControlChars.NewLine &
+                String.Join(ControlChars.NewLine, rules.Take(AlertRows).Select(Function(r) r.Description))
+            If rules.Count > AlertRows Then message &= ControlChars.NewLine & String.Format(Localization.RetrieveTextValue(BrokenRulesAlertTextAdditionalRowsKey), rules.Count - AlertRows)
+            Messaging.MessageForm.ShowMessage(Localization.RetrieveTextValue(BrokenRulesAlertTitleKey), message, MessageBoxButtons.OK)
+        End Sub
+
+        Private Function FormBusinessObjects() As List(Of Business.BusinessLayer)
+            Dim found As New List(Of Business.BusinessLayer)
+            Dim formType As Type = Me.GetType()
+            Do Until formType Is GetType(StandardForm)
+                Dim components As FieldInfo = formType.GetField("components", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                Dim container As IContainer = If(components Is Nothing, Nothing, TryCast(components.GetValue(Me), IContainer))
+                If container IsNot Nothing Then found.AddRange(container.Components.OfType(Of Business.BusinessLayer)())
+                formType = formType.BaseType
+            Loop
+            Return found.OrderBy(Function(b) b.InitializationPriority).ToList()
+        End Function
+
+        Private Function PrimaryAndChildren() As IEnumerable(Of Business.BusinessLayer)
+            Return {PrimaryBusinessObject}.Concat(FormBusinessObjects().Where(Function(b) b.ParentBusinessObject Is PrimaryBusinessObject))
+        End Function
+
+        Private Shared Iterator Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
+            For Each child As Control In Parent.Controls
+                Yield child
+                For Each grandChild As Control In AllControls(child)
+                    Yield grandChild
+                Next
+            Next
         End Function
 
         ''' <summary>Marks a control with an error icon and message; an empty message clears its mark.</summary>

@@ -35,7 +35,7 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
     ''' <summary>A group box whose Title is its caption.</summary>
     Public Class ThemedGroupBox
         Inherits System.Windows.Forms.GroupBox
-        Implements ISupportInitialize
+        Implements ISupportInitialize, IParentFormLoading
 
         Public Property ParentContainer As ContainerControl
         Public Property LocalizationKey As String
@@ -65,6 +65,10 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             ResumeLayout()
+        End Sub
+
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            Title = UI.Localization.Localize(LocalizationKey, Title)
         End Sub
     End Class
 
@@ -98,6 +102,7 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
     ''' <summary>The header band of a dialog: a gradient, a title, a detail line and an image.</summary>
     Public Class GradientFormHeader
         Inherits System.Windows.Forms.Control
+        Implements IParentFormLoading
 
         Private _Title As String
         Private _DetailText As String
@@ -155,6 +160,11 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
             End Set
         End Property
 
+        ''' <summary>The property PropertyToLocalize names is always Title in the designer files.</summary>
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            Title = UI.Localization.Localize(TitleLocalizationKey, Title)
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             If Width <= 0 OrElse Height <= 0 Then Return
             Using back As New LinearGradientBrush(ClientRectangle, PrimaryGradient, SecondaryGradient, LinearGradientMode.Vertical)
@@ -177,6 +187,7 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
     ''' <summary>A two-column list of "description: value" items, found by name.</summary>
     Public Class ThemedDetailWindow
         Inherits System.Windows.Forms.Control
+        Implements IParentFormLoading
 
         Private _Updating As Boolean
 
@@ -195,6 +206,12 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         Public Sub EndUpdate()
             _Updating = False
             Invalidate()
+        End Sub
+
+        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
+            For Each item As DetailWindowItem In Items
+                item.Description = UI.Localization.Localize(item.LocalizationKey, item.Description)
+            Next
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
