@@ -28,4 +28,17 @@ Public Class PermissionTests
         Assert.Same(Blocked, perm.GetInfoForContext(DayOfWeek.Sunday, TimeSpan.FromHours(13), "PC"))
     End Sub
 
+    ' A workstation pattern covers the whole name; ? stands for one character and * for any run of them.
+    <Fact>
+    Public Sub WorkstationPatternMatchesWholeNameWithWildcards()
+        Dim allDays As DaysOfWeek = CType(127, DaysOfWeek)
+        Dim matches = Function(pattern As String, name As String) New PermissionContext(Blocked, allDays, TimeSpan.Zero, TimeSpan.FromHours(24), pattern).IsMatch(DayOfWeek.Monday, TimeSpan.FromHours(1), name)
+
+        Assert.True(matches("WS-0?", "WS-01"))
+        Assert.False(matches("WS-0?", "WS-012"))
+        Assert.True(matches("LAB*.corp", "LAB7-X.corp"))
+        Assert.False(matches("PC1", "PC12"))
+        Assert.False(matches("PC.1", "PCX1"))
+    End Sub
+
 End Class

@@ -1,15 +1,64 @@
-''' <summary>A user signed in from a row of SFSUsers.</summary>
+''' <summary>
+''' A user signed in from a row of SFSUsers. His permissions are read once, at sign-in, from the two
+''' permission views; each GetPermission decides for the current day, time and workstation.
+''' </summary>
 Public Class LoggedInUser
     Inherits SecurityUser
 
     Private ReadOnly _UserPK As Integer
     Private ReadOnly _LockoutTime As TimeSpan
+    Private ReadOnly _IsAdministrator As Boolean
+    ' Permission keys compare as the database compares them, without regard to case.
+    Private ReadOnly _UserPermissions As New Dictionary(Of String, Permission)(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly _RolePermissions As New Dictionary(Of String, List(Of Permission))(StringComparer.OrdinalIgnoreCase)
 
     Private Sub New(ByVal User As BusinessObjects.SFSUsersBO)
         MyBase.New(DateTime.Now)
         _UserPK = User.us_pk
         _LockoutTime = If(User.us_IsSessionTimeoutSet, New TimeSpan(User.us_SessionTimeoutInterval), SecurityBasics.SessionTimeout)
+        _IsAdministrator = User.us_IsAdministrator
+
+        Using own As New BusinessObjects.SFSUserPermissionInfoBO
+            own.FillByUser(_UserPK)
+            For Each perm As KeyValuePair(Of String, Permission) In ReadPermissions(own, "up_Action", Function() own.pm_Key)
+                _UserPermissions.Add(perm.Key, perm.Value)
+            Next
+        End Using
+        Using roles As New BusinessObjects.SFSUserRolePermissionInfoBO
+            roles.FillByUser(_UserPK)
+            ' Rows are keyed by role and permission, so each role gives its own Permission.
+            For Each perm As KeyValuePair(Of String, Permission) In ReadPermissions(roles, "rp_Action", Function() roles.rl_pk & vbTab & roles.pm_Key)
+                Dim key As String = perm.Key.Substring(perm.Key.IndexOf(vbTab) + 1)
+                If Not _RolePermissions.ContainsKey(key) Then _RolePermissions.Add(key, New List(Of Permission))
+                _RolePermissions(key).Add(perm.Value)
+            Next
+        End Using
     End Sub
+
+    ''' <summary>
+    ''' One Permission per key from a view's rows: the assigned action is the default, and each restriction item
+    ''' of the assigned restriction set (ri_Action has a value) is a context whose action applies inside its days,
+    ''' its start and end minute and its workstation pattern.
+    ''' </summary>
+    Private Shared Function ReadPermissions(ByVal Rows As Business.BusinessLayer, ByVal ActionField As String, ByVal KeyOf As Func(Of String)) As Dictionary(Of String, Permission)
+        Dim defaults As New Dictionary(Of String, PermissionInfo)
+        Dim contexts As New Dictionary(Of String, List(Of PermissionContext))
+        If Rows.MoveFirst() Then
+            Do
+                Dim key As String = KeyOf()
+                Dim denied As DeniedActions = CType(Rows("pm_BlockedAction"), DeniedActions)
+                Dim msgOrKey As String = CStr(Rows("pm_BlockedMsgOrKey"))
+                If Not defaults.ContainsKey(key) Then
+                    defaults.Add(key, New PermissionInfo(CType(Rows(ActionField), PermissionAction), denied, msgOrKey))
+                    contexts.Add(key, New List(Of PermissionContext))
+                End If
+                If Not IsDBNull(Rows("ri_Action")) Then
+                    contexts(key).Add(New PermissionContext(New PermissionInfo(CType(Rows("ri_Action"), PermissionAction), denied, msgOrKey), CType(Rows("ri_DaysOfWeek"), DaysOfWeek), TimeSpan.FromMinutes(CInt(Rows("ri_StartTime"))), TimeSpan.FromMinutes(CInt(Rows("ri_EndTime"))), CStr(Rows("ri_Workstation"))))
+                End If
+            Loop While Rows.MoveNext()
+        End If
+        Return defaults.ToDictionary(Function(d) d.Key, Function(d) New Permission(d.Value, contexts(d.Key).ToArray()))
+    End Function
 
     ''' <summary>Makes the user in the BO's current row the current user.</summary>
     Public Shared Sub SetLoggedOnUser(ByVal User As BusinessObjects.SFSUsersBO)
@@ -18,7 +67,7 @@ Public Class LoggedInUser
 
     ''' <summary>The user in the BO's current row with his permissions, without making him current.</summary>
     Public Shared Function CreateNew(ByVal users As BusinessObjects.SFSUsersBO) As LoggedInUser
-        Throw New NotImplementedException("LoggedInUser.CreateNew: loading the user's permissions (SFSUserPermissionInfoBO, SFSUserRolePermissionInfoBO) is issue 6.")
+        Return New LoggedInUser(users)
     End Function
 
     Public Overrides ReadOnly Property UserPK() As Integer
@@ -27,8 +76,17 @@ Public Class LoggedInUser
         End Get
     End Property
 
+    ''' <summary>
+    ''' An administrator, and a form or command without a key, are granted. Else the user's own assignment
+    ''' replaces his roles'; among his roles the highest action wins; a key assigned nowhere is blocked.
+    ''' </summary>
     Public Overrides Function GetPermission(ByVal Key As String) As PermissionInfo
-        Throw New NotImplementedException("LoggedInUser.GetPermission: permission evaluation is issue 6.")
+        If _IsAdministrator OrElse String.IsNullOrEmpty(Key) Then Return PermissionInfo.GrantedInfo
+        If _UserPermissions.ContainsKey(Key) Then Return _UserPermissions(Key).GetInfoForContext()
+        If _RolePermissions.ContainsKey(Key) Then
+            Return _RolePermissions(Key).Select(Function(p) p.GetInfoForContext()).OrderByDescending(Function(i) i.Action).First()
+        End If
+        Return New PermissionInfo(PermissionAction.Blocked)
     End Function
 
     ''' <summary>The user's own session timeout where one is set, else SecurityBasics.SessionTimeout.</summary>

@@ -175,11 +175,11 @@ Public Class PermissionContext
         'Escape any invalid characters that may be in the workstation name
         Dim Result As String = Regex.Escape(Workstation)
 
-        'Replace "*" with ".*" and "?" with "." in the string
-        Result = Result.Replace("*", ".*")
-        Result = Result.Replace("?", ".")
+        'Replace the escaped "*" with ".*" and "?" with "." in the string; the pattern covers the whole name
+        Result = Result.Replace("\*", ".*")
+        Result = Result.Replace("\?", ".")
 
-        Return Result
+        Return "^" & Result & "$"
     End Function
 
     ''' <summary>
@@ -219,8 +219,7 @@ Public Class PermissionContext
             Result = (TimeOfDay >= _StartTime AndAlso TimeOfDay <= _EndTime)
 
             ' AndAlso skips the workstation test when the time is outside the window.
-            ' Regex.IsMatch reports a match anywhere in the name and throws ArgumentNullException
-            ' when Workstation is Nothing.
+            ' Regex.IsMatch throws ArgumentNullException when Workstation is Nothing.
             Result = Result AndAlso Regex.IsMatch(Workstation, _WorkStationRegex)
         End If
 
