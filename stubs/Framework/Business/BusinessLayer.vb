@@ -1,8 +1,7 @@
 ' Stand-in for the framework's VelmeNex.ZennoRia.Business.BusinessLayerBase and BusinessLayer, the base
-' classes of the business objects. The in-memory part is here: the typed CurrentDataTable, the view with
-' filter, sort and current-row position, navigation, broken rules. Database access, saving and the
-' editing life cycle are declared with the signatures the business objects use and throw until
-' issue 5 implements them on SQLite.
+' classes of the business objects: the typed CurrentDataTable, the view with filter, sort and
+' current-row position, navigation, broken rules, and the fills, rule checks and saves that run on the
+' data source registered under the business object's DataSourceKey (SQLite, see Data.DataSource).
 
 Namespace VelmeNex.ZennoRia.Business
 
@@ -15,6 +14,7 @@ Namespace VelmeNex.ZennoRia.Business
         Private _View As DataView
         Private _Position As Integer
         Private _ShowDeletedRows As Boolean
+        Private _PinnedRow As DataRow
 
         Protected Sub New()
         End Sub
@@ -46,14 +46,17 @@ Namespace VelmeNex.ZennoRia.Business
 
         Private ReadOnly Property View As DataView
             Get
-                If _View Is Nothing Then
-                    Dim table As New DataTable(Me.GetType().Name)
-                    table.Columns.AddRange(CreateTableSchema())
-                    CurrentDataTable = table
-                End If
+                If _View Is Nothing Then CurrentDataTable = NewTable()
                 Return _View
             End Get
         End Property
+
+        ''' <summary>An empty table of CreateTableSchema's columns.</summary>
+        Friend Function NewTable() As DataTable
+            Dim table As New DataTable(Me.GetType().Name)
+            table.Columns.AddRange(CreateTableSchema())
+            Return table
+        End Function
 
         Private ReadOnly Property RowStates As DataViewRowState
             Get
@@ -64,6 +67,7 @@ Namespace VelmeNex.ZennoRia.Business
         ''' <summary>The current row, Nothing when the view is empty.</summary>
         Public ReadOnly Property CurrentRow As DataRow
             Get
+                If _PinnedRow IsNot Nothing Then Return _PinnedRow
                 If _Position < 0 OrElse _Position >= View.Count Then Return Nothing
                 Return View(_Position).Row
             End Get
@@ -140,7 +144,7 @@ Namespace VelmeNex.ZennoRia.Business
             If row IsNot Nothing Then SeekRow(Function(r) r Is row)
         End Sub
 
-        Private Function SeekRow(ByVal Match As Func(Of DataRow, Boolean)) As Boolean
+        Friend Function SeekRow(ByVal Match As Func(Of DataRow, Boolean)) As Boolean
             For i As Integer = 0 To View.Count - 1
                 If Match(View(i).Row) Then
                     _Position = i
@@ -149,6 +153,18 @@ Namespace VelmeNex.ZennoRia.Business
             Next
             Return False
         End Function
+
+        ''' <summary>Makes Row the current row while Work runs, also a row the view does not show (a deleted
+        ''' one, or one a filter hides): Save checks and writes each pending row so.</summary>
+        Friend Sub WithCurrentRow(ByVal Row As DataRow, ByVal Work As Action)
+            Dim outer As DataRow = _PinnedRow
+            _PinnedRow = Row
+            Try
+                Work()
+            Finally
+                _PinnedRow = outer
+            End Try
+        End Sub
 
         ''' <summary>Makes the first row of the view that matches a DataView expression current.</summary>
         Public Function Seek(ByVal FilterExpression As String) As Boolean
@@ -266,76 +282,239 @@ Namespace VelmeNex.ZennoRia.Business
 
 #End Region
 
-#Region " Data access (issue 5) "
+#Region " Data access "
 
-        Private Shared Function NotYet(ByVal What As String) As NotImplementedException
-            Return New NotImplementedException("BusinessLayer." & What & " needs the data source on SQLite: issue 5.")
-        End Function
+        Private ReadOnly Property DataSource As Data.DataSource
+            Get
+                Dim source As Data.DataSource = Nothing
+                If Not Data.DataLayer.DataSources.TryGetValue(If(DataSourceKey, String.Empty), source) Then Throw New BusinessLayerException("No data source is registered under the key """ & DataSourceKey & """.")
+                Return source
+            End Get
+        End Property
 
-        ''' <summary>Runs the SELECT and replaces CurrentDataTable with its result (the reader's columns).</summary>
+        ''' <summary>Runs the SELECT and makes its rows the rows of the business object. The table keeps the
+        ''' typed columns of CreateTableSchema, whatever the query returns: a query of some of them leaves
+        ''' the others DBNull, and a column only the query has (a joined table's, read through Item) is
+        ''' added to the table.</summary>
         Protected Sub FillDataTable(ByVal Command As SqlCommand)
-            Throw NotYet("FillDataTable")
+            Dim table As DataTable = NewTable()
+            DataSource.Fill(Command, table)
+            CurrentDataTable = table
+            EditingState = BusinessEditingState.Browsing
+            OnCurrentDataTableRefilled()
         End Sub
 
         Protected Sub FillDataTable(ByVal SelectStatement As String)
-            Throw NotYet("FillDataTable")
+            FillDataTable(New SqlCommand(SelectStatement))
         End Sub
 
         Public Sub FillByPrimaryKey(ByVal PrimaryKey As Integer)
-            Throw NotYet("FillByPrimaryKey")
+            FillWhere(PrimaryKeyFields(0), PrimaryKey)
         End Sub
 
         Public Sub FillByParentPrimaryKey(ByVal ParentPrimaryKey As Integer)
-            Throw NotYet("FillByParentPrimaryKey")
+            FillWhere(ParentRelationship.ForeignKeyField(0), ParentPrimaryKey)
+        End Sub
+
+        Private Sub FillWhere(ByVal FieldName As String, ByVal Value As Integer)
+            Dim command As New SqlCommand("SELECT " & AllFieldNames & " FROM " & TableNameAndSchema & " WHERE [" & FieldName & "] = @value")
+            command.Parameters.AddWithValue("@value", Value)
+            FillDataTable(command)
         End Sub
 
         Protected Function ExecuteScalar(ByVal Command As SqlCommand) As Object
-            Throw NotYet("ExecuteScalar")
+            Return DataSource.ExecuteScalar(Command)
         End Function
 
         Protected Function ExecuteNonQuery(ByVal Command As SqlCommand) As Integer
-            Throw NotYet("ExecuteNonQuery")
+            Return DataSource.ExecuteNonQuery(Command)
         End Function
 
 #End Region
 
-#Region " Editing (issue 5) "
+#Region " Editing "
 
-        ''' <summary>Adds a row with defaults and a temporary key, and enters the Adding state.</summary>
+        ''' <summary>Adds a row (see NewRow) and enters the Adding state.</summary>
         Public Sub Add()
-            Throw NotYet("Add")
+            NewRow()
+            EditingState = BusinessEditingState.Adding
         End Sub
 
+        ''' <summary>Adds a row and makes it current: a temporary key (-1, -2 ... so that each new row has
+        ''' one of its own until the database gives it one), the type's default in every other column (they
+        ''' are NOT NULL), the foreign key of the parent business object's current row, then the
+        ''' SetDefaultValues handlers' values.</summary>
         Public Sub NewRow()
-            Throw NotYet("NewRow")
+            Dim row As DataRow = CurrentDataTable.NewRow()
+            If PrimaryKeyFields.Length = 1 Then
+                _TemporaryKey -= 1
+                row(PrimaryKeyFields(0)) = _TemporaryKey
+            End If
+            For Each column As DataColumn In CurrentDataTable.Columns
+                If row.IsNull(column) Then row(column) = TypeDefault(column.DataType)
+            Next
+            Dim parentRow As DataRow = If(ParentBusinessObject Is Nothing OrElse ParentRelationship Is Nothing, Nothing, ParentBusinessObject.CurrentRow)
+            If parentRow IsNot Nothing Then
+                For i As Integer = 0 To ParentRelationship.ForeignKeyField.Length - 1
+                    row(ParentRelationship.ForeignKeyField(i)) = parentRow(ParentRelationship.ParentPrimaryKeyField(i))
+                Next
+            End If
+            CurrentDataTable.Rows.Add(row)
+            SeekRow(Function(r) r Is row)
+            RaiseEvent SetDefaultValues()
         End Sub
+
+        Private Shared Function TypeDefault(ByVal Type As Type) As Object
+            If Type Is GetType(String) Then Return String.Empty
+            If Type Is GetType(Date) Then Return Date.Now
+            Return If(Type.IsValueType, Activator.CreateInstance(Type), DBNull.Value)
+        End Function
 
         Public Sub Edit()
-            Throw NotYet("Edit")
+            EditingState = BusinessEditingState.Editing
         End Sub
 
-        ''' <summary>Marks the current row deleted; returns the number of rows deleted (0 when declined).
-        ''' The callers fit "DeferSave = False: write the delete at once".</summary>
+        ''' <summary>Marks the current row deleted (a row never saved is dropped) and returns the number of
+        ''' rows deleted. With DeferSave False the delete is saved at once and counts only when it was
+        ''' written (OnBeforeDelete may cancel it); the callers that pass True, or nothing, save later.</summary>
         Public Function DeleteCurrentRow(Optional ByVal DeferSave As Boolean = True) As Integer
-            Throw NotYet("DeleteCurrentRow")
+            Dim row As DataRow = CurrentRow
+            If row Is Nothing Then Return 0
+            row.Delete()
+            If Not DeferSave Then Save()
+            Return If(DeferSave OrElse row.RowState = DataRowState.Detached, 1, 0)
         End Function
 
+        ''' <summary>Checks the rules of every added or changed row and calls OnBeforeSave for each; a broken
+        ''' rule or a cancel refuses the save (Failed, nothing written). Otherwise writes every pending row
+        ''' in one transaction (see WriteRow), accepts the changes and calls OnAfterSave.</summary>
         Public Function Save() As Data.SaveUndoResult
-            Throw NotYet("Save")
+            Dim pending As List(Of DataRow) = CurrentDataTable.Rows.Cast(Of DataRow)().Where(Function(r) r.RowState <> DataRowState.Unchanged).ToList()
+            Dim changed As List(Of DataRow) = pending.Where(Function(r) r.RowState <> DataRowState.Deleted).ToList()
+            Dim e As New BeforeSaveUndoEventArgs()
+            BrokenRules.Clear()
+            changed.ForEach(Sub(r) WithCurrentRow(r, Sub() CheckRulesOnRow(False)))
+            changed.ForEach(Sub(r) WithCurrentRow(r, Sub() OnBeforeSave(e)))
+            If e.Cancel OrElse BrokenRules.Count > 0 Then Return Data.SaveUndoResult.Failed
+            Dim source As Data.DataSource = DataSource
+            source.Execute("BEGIN")
+            Try
+                If Not pending.All(Function(r) WriteRow(source, r)) Then
+                    source.Execute("ROLLBACK")
+                    AddBrokenRule(TableName, "The row was changed or deleted by someone else after it was read.")
+                    Return Data.SaveUndoResult.Failed
+                End If
+                source.Execute("COMMIT")
+            Catch
+                source.Execute("ROLLBACK")
+                Throw
+            End Try
+            CurrentDataTable.AcceptChanges()
+            EditingState = BusinessEditingState.Browsing
+            OnAfterSave(New AfterSaveUndoEventArgs())
+            Return Data.SaveUndoResult.Success
         End Function
 
+        Private _TemporaryKey As Integer
+
+        ''' <summary>Temporary keys of saved rows and the keys the database gave them; a child business
+        ''' object whose ParentBusinessObject this is writes its rows with the new keys.</summary>
+        Private ReadOnly _SavedKeys As New Dictionary(Of Object, Object)
+
+        ''' <summary>Writes one pending row with the stand-in's own SQL, its values as parameters; False when
+        ''' the UpdateConcurrencyType's check finds the stored row changed or gone. An insert takes the
+        ''' identity key; the version column starts at 1 and each update adds one in the database (read
+        ''' back, as another writer may have added one too). A deleted row is back in place while
+        ''' OnBeforeDelete runs (it reads the row), and stays when that cancels the delete.</summary>
+        Private Function WriteRow(ByVal Source As Data.DataSource, ByVal Row As DataRow) As Boolean
+            Dim key As String = PrimaryKeyFields(0)
+            Dim command As New SqlCommand()
+            If Row.RowState = DataRowState.Deleted Then
+                Row.RejectChanges()
+                Dim e As New BeforeDeleteEventArgs()
+                WithCurrentRow(Row, Sub() OnBeforeDelete(e))
+                If e.Cancel Then Return True
+                Row.Delete()
+                command.CommandText = "DELETE FROM " & TableNameAndSchema & WhereUnchanged(command, Row)
+                Return Source.ExecuteNonQuery(command) > 0 OrElse UpdateConcurrencyType = Data.ConcurrencyTypeOptions.None
+            End If
+            If ParentBusinessObject IsNot Nothing AndAlso ParentRelationship IsNot Nothing Then
+                For Each field As String In ParentRelationship.ForeignKeyField
+                    Dim savedKey As Object = Nothing
+                    If ParentBusinessObject._SavedKeys.TryGetValue(Row(field), savedKey) Then Row(field) = savedKey
+                Next
+            End If
+            Dim added As Boolean = Row.RowState = DataRowState.Added
+            Dim version As DataColumn = VersionColumn
+            Dim excluded As String() = If(added, FieldsToExcludeFromInsert, FieldsToExcludeFromUpdate)
+            Dim fields As List(Of String) = AllFieldsList.Where(Function(f) f <> key AndAlso Not excluded.Contains(f)).ToList()
+            If added Then
+                If version IsNot Nothing Then Row(version) = 1
+                command.CommandText = "INSERT INTO " & TableNameAndSchema & " ([" & String.Join("],[", fields) & "]) VALUES (" & String.Join(",", fields.Select(Function(f) AddParameter(command, Row(f)))) & ")"
+                Source.ExecuteNonQuery(command)
+                Dim temporaryKey As Object = Row(key)
+                Row(key) = Source.ExecuteScalar(New SqlCommand("SELECT last_insert_rowid()"))
+                _SavedKeys(temporaryKey) = Row(key)
+                Return True
+            End If
+            Dim isVersion As Func(Of String, Boolean) = Function(f) version IsNot Nothing AndAlso f = version.ColumnName
+            command.CommandText = "UPDATE " & TableNameAndSchema & " SET " & String.Join(",", fields.Select(Function(f) "[" & f & "] = " & If(isVersion(f), "[" & f & "] + 1", AddParameter(command, Row(f))))) & WhereUnchanged(command, Row)
+            If Source.ExecuteNonQuery(command) = 0 Then Return UpdateConcurrencyType = Data.ConcurrencyTypeOptions.None
+            If version IsNot Nothing Then
+                Dim read As New SqlCommand()
+                read.CommandText = "SELECT [" & version.ColumnName & "] FROM " & TableNameAndSchema & " WHERE [" & key & "] = " & AddParameter(read, Row(key))
+                Row(version) = Source.ExecuteScalar(read)
+            End If
+            Return True
+        End Function
+
+        ''' <summary>The column RowVersionOrTimestampColumn names (in any case), Nothing when it names none.</summary>
+        Private ReadOnly Property VersionColumn As DataColumn
+            Get
+                Return If(String.IsNullOrEmpty(RowVersionOrTimestampColumn), Nothing, CurrentDataTable.Columns(RowVersionOrTimestampColumn))
+            End Get
+        End Property
+
+        ''' <summary>The WHERE clause that finds the row as it was read: by its key, and as the
+        ''' UpdateConcurrencyType asks, by its version too or by all its original values.</summary>
+        Private Function WhereUnchanged(ByVal Command As SqlCommand, ByVal Row As DataRow) As String
+            Dim fields As New List(Of String) From {PrimaryKeyFields(0)}
+            If UpdateConcurrencyType = Data.ConcurrencyTypeOptions.VersionColumn AndAlso VersionColumn IsNot Nothing Then fields.Add(VersionColumn.ColumnName)
+            If UpdateConcurrencyType = Data.ConcurrencyTypeOptions.UseOriginalData Then fields = AllFieldsList
+            Return " WHERE " & String.Join(" AND ", fields.Select(Function(f) "[" & f & "] IS " & AddParameter(Command, Row(f, DataRowVersion.Original))))
+        End Function
+
+        Private Shared Function AddParameter(ByVal Command As SqlCommand, ByVal Value As Object) As String
+            Dim name As String = "@p" & Command.Parameters.Count
+            Command.Parameters.AddWithValue(name, Value)
+            Return name
+        End Function
+
+        ''' <summary>Drops the pending changes of the current row (UndoRow) or of all rows and leaves the
+        ''' editing state. The rows are then as the last fill or save left them, so
+        ''' OnCurrentDataTableRefilled runs again (the first row becomes current).</summary>
         Public Function Undo(ByVal UndoType As BusinessUndoType) As Data.SaveUndoResult
-            Throw NotYet("Undo")
+            If UndoType = BusinessUndoType.UndoRow Then
+                CurrentRow?.RejectChanges()
+            Else
+                CurrentDataTable.RejectChanges()
+            End If
+            EditingState = BusinessEditingState.Browsing
+            OnCurrentDataTableRefilled()
+            Return Data.SaveUndoResult.Success
         End Function
 
-        ''' <summary>Checks the required fields and raises CheckRulesOnCurrentRow without saving; True when
-        ''' no rule is broken. What the Boolean one caller passes (True) selects is not plain from the files.</summary>
-        Public Function CheckRulesOnRow() As Boolean
-            Throw NotYet("CheckRulesOnRow")
-        End Function
-
-        Public Function CheckRulesOnRow(ByVal Choice As Boolean) As Boolean
-            Throw NotYet("CheckRulesOnRow")
+        ''' <summary>Checks the current row without saving: its required fields, then the handlers of
+        ''' CheckRulesOnCurrentRow. True when no rule is broken. With ClearBrokenRules False the rules
+        ''' found before stay (Save checks several rows).</summary>
+        Public Function CheckRulesOnRow(Optional ByVal ClearBrokenRules As Boolean = True) As Boolean
+            If ClearBrokenRules Then BrokenRules.Clear()
+            For Each field As RequiredField In RequiredFields
+                Dim value As Object = CurrentRow(field.FieldName)
+                If IsDBNull(value) OrElse (TypeOf value Is String AndAlso CStr(value).Trim().Length = 0) Then AddBrokenRuleByKey(field.FieldName, "SFSTText - ErrorProviderRequiredFieldDescKey")
+            Next
+            RaiseEvent CheckRulesOnCurrentRow(New CheckRulesEventArgs())
+            Return BrokenRules.Count = 0
         End Function
 
         Public ReadOnly Property IsDirty As Boolean

@@ -1,5 +1,7 @@
 ' Stand-in for the framework's VelmeNex.ZennoRia.Data namespace: the registry of data sources, the
-' concurrency and save results enums and the formatting helper the business objects use.
+' concurrency and save results enums and the formatting helper the business objects use. SQLite
+' (Debian Mono's Mono.Data.Sqlite) stands in for SQL Server: a data source runs the business
+' objects' SqlCommands on it unchanged, with the same text, parameter names and values.
 
 Namespace VelmeNex.ZennoRia.Data
 
@@ -13,12 +15,84 @@ Namespace VelmeNex.ZennoRia.Data
 
     End Class
 
-    ''' <summary>A database the business objects' commands run on.</summary>
+    ''' <summary>A database the business objects' commands run on: a SQLite database file.</summary>
     Public Class DataSource
+        Implements IDisposable
+
+        Private ReadOnly _Connection As SqliteConnection
+
+        ''' <summary>Opens the file as schema dbo of an empty in-memory database, so that the names the
+        ''' SQL texts use, [dbo].[SFSUsers], dbo.SFSPermissions and bare SFSRoles, all find its tables.</summary>
+        Public Sub New(ByVal FileName As String)
+            _Connection = New SqliteConnection("Data Source=:memory:")
+            _Connection.Open()
+            Execute("ATTACH DATABASE @file AS dbo", "@file", FileName)
+        End Sub
+
+        ''' <summary>Creates a database file and runs the script (the schema) in it.</summary>
+        Public Shared Sub CreateDatabase(ByVal FileName As String, ByVal Script As String)
+            Using connection As New SqliteConnection("Data Source=" & FileName), command As SqliteCommand = connection.CreateCommand()
+                connection.Open()
+                command.CommandText = Script
+                command.ExecuteNonQuery()
+            End Using
+        End Sub
 
         Public Function ExecuteScalar(ByVal Command As SqlCommand) As Object
-            Throw New NotImplementedException("DataSource.ExecuteScalar: the data source on SQLite is issue 5.")
+            Using sqlite As SqliteCommand = ToSqlite(Command)
+                Return sqlite.ExecuteScalar()
+            End Using
         End Function
+
+        ''' <summary>Runs the statements (one or more) and returns the number of rows they changed.</summary>
+        Public Function ExecuteNonQuery(ByVal Command As SqlCommand) As Integer
+            Using sqlite As SqliteCommand = ToSqlite(Command)
+                Return sqlite.ExecuteNonQuery()
+            End Using
+        End Function
+
+        ''' <summary>Adds the rows of a SELECT to Table. A column the table has takes the values converted
+        ''' to its type (a business object's Int32 column gets Int32, not SQLite's Int64); a column
+        ''' only the query has (a joined table's column) is added with the reader's type.</summary>
+        Friend Sub Fill(ByVal Command As SqlCommand, ByVal Table As DataTable)
+            Using sqlite As SqliteCommand = ToSqlite(Command), reader As IDataReader = sqlite.ExecuteReader()
+                Dim columns(reader.FieldCount - 1) As DataColumn
+                For i As Integer = 0 To columns.Length - 1
+                    columns(i) = If(Table.Columns(reader.GetName(i)), Table.Columns.Add(reader.GetName(i), reader.GetFieldType(i)))
+                Next
+                While reader.Read()
+                    Dim row As DataRow = Table.NewRow()
+                    For i As Integer = 0 To columns.Length - 1
+                        row(columns(i)) = reader.GetValue(i)
+                    Next
+                    Table.Rows.Add(row)
+                End While
+            End Using
+            Table.AcceptChanges()
+        End Sub
+
+        ''' <summary>Runs a statement of the stand-in's own (a transaction's BEGIN, COMMIT or ROLLBACK, ATTACH).</summary>
+        Friend Sub Execute(ByVal Sql As String, ByVal ParamArray NamesAndValues() As Object)
+            Dim command As New SqlCommand(Sql)
+            For i As Integer = 0 To NamesAndValues.Length - 1 Step 2
+                command.Parameters.AddWithValue(CStr(NamesAndValues(i)), NamesAndValues(i + 1))
+            Next
+            ExecuteNonQuery(command)
+        End Sub
+
+        Private Function ToSqlite(ByVal Command As SqlCommand) As SqliteCommand
+            Dim sqlite As SqliteCommand = _Connection.CreateCommand()
+            sqlite.CommandText = Command.CommandText
+            For Each parameter As SqlParameter In Command.Parameters
+                Dim value As Object = If(parameter.Value, DBNull.Value)
+                sqlite.Parameters.AddWithValue(parameter.ParameterName, If(TypeOf value Is [Enum], Convert.ToInt32(value), value))
+            Next
+            Return sqlite
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _Connection.Dispose()
+        End Sub
 
     End Class
 

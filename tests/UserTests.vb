@@ -1,0 +1,143 @@
+''' <summary>Users through SFSUsersBO as the user editor, the password-change dialog and the login use it, on a
+''' database of their own.</summary>
+<Xunit.Collection(TestDatabase.Collection)>
+Public Class UserTests
+    Implements IDisposable
+
+    Private ReadOnly _Db As New TestDatabase()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Db.Dispose()
+    End Sub
+
+    ''' <summary>Adds a user as the user editor does (not saved yet).</summary>
+    Friend Shared Function NewUser(ByVal Name As String, ByVal Password As String) As BusinessObjects.SFSUsersBO
+        Dim user As New BusinessObjects.SFSUsersBO()
+        user.Add()
+        user.us_Username = Name
+        user.us_FirstName = Name
+        user.us_LastName = "Tester"
+        user.us_PasswordPlainText = Password
+        user.us_ConfirmPassword = Password
+        Return user
+    End Function
+
+    Friend Shared Function SaveNewUser(ByVal Name As String, ByVal Password As String) As BusinessObjects.SFSUsersBO
+        Dim user As BusinessObjects.SFSUsersBO = NewUser(Name, Password)
+        Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
+        Return user
+    End Function
+
+    ''' <summary>The rules a business object's row breaks: each one's text key, else its text.</summary>
+    Friend Shared Function Broken(ByVal BusinessObject As VelmeNex.ZennoRia.Business.BusinessLayer) As String()
+        Return BusinessObject.BrokenRules.Select(Function(r) If(r.LocalizationKey.Length > 0, r.LocalizationKey, r.Description)).ToArray()
+    End Function
+
+    ' A saved user signs in (the name in any case) with the password kept in its encrypted us_Data. The same
+    ' blob under another user's name fails its check, and that user cannot sign in with it.
+    <Fact>
+    Public Sub SavedUserSignsInAndABlobMovedToAnotherUserIsRefused()
+        Dim alice As BusinessObjects.SFSUsersBO = SaveNewUser("alice", "Kx9#mPq2")
+        SaveNewUser("bob", "Wq7$zLr4")
+        Dim user As BusinessObjects.SFSUsersBO = Nothing
+        Assert.Equal(Login.LoginResult.Success, Login.AuthenticateUser("ALICE", "Kx9#mPq2", "", user))
+        Assert.Equal(alice.us_pk, user.us_pk)
+        Assert.True(user.IsDataValid())
+
+        _Db.Execute("UPDATE SFSUsers SET us_Data = (SELECT us_Data FROM SFSUsers WHERE us_Username = 'alice') WHERE us_Username = 'bob'")
+        Dim bob As New BusinessObjects.SFSUsersBO()
+        bob.FillByUserName("bob")
+        Assert.False(bob.IsDataValid())
+        Assert.Equal(Login.LoginResult.Failure, Login.AuthenticateUser("bob", "Kx9#mPq2", "", user))
+    End Sub
+
+    ' The password-change dialog clears the password, calls Edit, takes the new one and its confirmation and
+    ' calls CheckRulesOnRow(True): complexity, history, minimum age and minimum length each refuse with their
+    ' text; a good password passes.
+    <Fact>
+    Public Sub PasswordRulesRefuseWithTheirTexts()
+        SaveNewUser("alice", "Kx9#mPq2")
+        Dim user As New BusinessObjects.SFSUsersBO()
+        user.FillByUserName("alice")
+        Dim check = Function(Password As String) As String()
+                        user.us_PasswordPlainText = Password
+                        user.us_ConfirmPassword = Password
+                        user.CheckRulesOnRow(True)
+                        Return Broken(user)
+                    End Function
+        user.Edit()
+        Assert.Contains("SFST_PasswordComplexityRequirements", check("lowercase1"))
+
+        user.IgnorePasswordMinAge = True
+        Assert.Empty(check("Zt5%vBn8"))
+        Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
+        user.IgnorePasswordMinAge = False
+        Dim rules As String() = check("Kx9#mPq2")
+        Assert.Contains(String.Format(Text("SFST_NewPasswordInHistory"), 10), rules)
+        Assert.Contains(String.Format(Text("SFST_MustWaitBeforePasswordChange"), VelmeNex.ZennoRia.Data.Formatting.TimeSpanToString(TimeSpan.FromDays(2))), rules)
+
+        Dim preferences As New BusinessObjects.SFSPreferencesBO()
+        preferences.FillAll(0)
+        preferences.sp_PwMinLength = 10
+        preferences.Save()
+        user.IgnorePasswordMinAge = True
+        Assert.Equal({String.Format(Text("SFST_PasswordMinCharacterLength"), 10)}, check("Ab1#Cd2$"))
+    End Sub
+
+    ' Cancelling the password change undoes the row: the stored password is back and nothing is left to save.
+    <Fact>
+    Public Sub UndoBringsTheStoredPasswordBack()
+        SaveNewUser("alice", "Kx9#mPq2")
+        Dim user As New BusinessObjects.SFSUsersBO()
+        user.FillByUserName("alice")
+        user.us_PasswordPlainText = String.Empty
+        user.Edit()
+        Assert.True(user.IsDirty)
+        user.Undo(VelmeNex.ZennoRia.Business.BusinessUndoType.UndoRow)
+        Assert.False(user.IsDirty)
+        Assert.Equal("Kx9#mPq2", user.us_PasswordPlainText)
+    End Sub
+
+    ' The two views give a user's own permission, overriding, one row per item of its restriction set, and the
+    ' permissions of the user's roles (here with no restriction set: no ri_Action). The user and its links are
+    ' added as the user editor adds them, the links pointing at the new user's temporary key until it is saved.
+    <Fact>
+    Public Sub ViewsGiveAUsersOwnAndRolePermissionsWithTheirRestrictionItems()
+        _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('Orders.Edit'), ('Orders.View')")
+        _Db.Execute("INSERT INTO SFSRestrictions (rs_Name) VALUES ('Office hours')")
+        _Db.Execute("INSERT INTO SFSRestrictionItems (ri_rs_pk, ri_Action, ri_StartTime, ri_EndTime) VALUES (1, 1, 480, 720), (1, 1, 780, 1020)")
+        _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks')")
+        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 2, 2)")
+        Dim user As BusinessObjects.SFSUsersBO = NewUser("carol", "Kx9#mPq2")
+        Dim ownPermissions As New BusinessObjects.SFSUsersXPermissionsBO() With {.ParentBusinessObject = user}
+        ownPermissions.NewRow()
+        ownPermissions.up_us_pk = user.us_pk
+        ownPermissions.up_pm_pk = 1
+        ownPermissions.up_Action = PermissionAction.Granted
+        ownPermissions.up_Restriction = 1
+        Dim userRoles As New BusinessObjects.SFSUsersXRolesBO() With {.ParentBusinessObject = user}
+        userRoles.NewRow()
+        userRoles.ur_rl_pk = 1
+        For Each businessObject As VelmeNex.ZennoRia.Business.BusinessLayer In {user, ownPermissions, userRoles}
+            Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, businessObject.Save())
+        Next
+
+        Dim own As New BusinessObjects.SFSUserPermissionInfoBO()
+        own.FillByUser(user.us_pk)
+        Assert.Equal({"Orders.Edit/480", "Orders.Edit/780"}, own.GetEnumerable().Cast(Of BusinessObjects.SFSUserPermissionInfoBO)().Select(Function(p) p.pm_Key & "/" & p.ri_StartTime).ToArray())
+        Assert.Equal(PermissionAction.Granted, own.up_Action)
+        Assert.Equal(PermissionAction.ReadOnly, own.ri_Action.Value)
+        Dim byRole As New BusinessObjects.SFSUserRolePermissionInfoBO()
+        byRole.FillByUser(user.us_pk)
+        Assert.Equal(1, byRole.Count)
+        Assert.Equal("Clerks", byRole.rl_Role)
+        Assert.Equal("Orders.View", byRole.pm_Key)
+        Assert.Equal(PermissionAction.Granted, byRole.rp_Action)
+        Assert.False(byRole.ri_Action.HasValue)
+    End Sub
+
+    Private Shared Function Text(ByVal Key As String) As String
+        Return VelmeNex.ZennoRia.UI.Localization.RetrieveTextValue(Key)
+    End Function
+
+End Class
