@@ -519,7 +519,7 @@ Namespace VelmeNex.ZennoRia.Business
 
         Public ReadOnly Property IsDirty As Boolean
             Get
-                Return CurrentDataTable.GetChanges() IsNot Nothing
+                Return CurrentDataTable.Rows.Cast(Of DataRow)().Any(Function(r) r.RowState <> DataRowState.Unchanged)
             End Get
         End Property
 

@@ -26,7 +26,9 @@ Namespace VelmeNex.ZennoRia.Data
         Public Sub New(ByVal FileName As String)
             _Connection = New SqliteConnection("Data Source=:memory:")
             _Connection.Open()
-            Execute("ATTACH DATABASE @file AS dbo", "@file", FileName)
+            Dim attach As New SqlCommand("ATTACH DATABASE @file AS dbo")
+            attach.Parameters.AddWithValue("@file", FileName)
+            ExecuteNonQuery(attach)
         End Sub
 
         ''' <summary>Creates a database file and runs the script (the schema) in it.</summary>
@@ -71,21 +73,16 @@ Namespace VelmeNex.ZennoRia.Data
             Table.AcceptChanges()
         End Sub
 
-        ''' <summary>Runs a statement of the stand-in's own (a transaction's BEGIN, COMMIT or ROLLBACK, ATTACH).</summary>
-        Friend Sub Execute(ByVal Sql As String, ByVal ParamArray NamesAndValues() As Object)
-            Dim command As New SqlCommand(Sql)
-            For i As Integer = 0 To NamesAndValues.Length - 1 Step 2
-                command.Parameters.AddWithValue(CStr(NamesAndValues(i)), NamesAndValues(i + 1))
-            Next
-            ExecuteNonQuery(command)
+        ''' <summary>Runs a statement of the stand-in's own with no values (a transaction's BEGIN, COMMIT, ROLLBACK).</summary>
+        Friend Sub Execute(ByVal Sql As String)
+            ExecuteNonQuery(New SqlCommand(Sql))
         End Sub
 
         Private Function ToSqlite(ByVal Command As SqlCommand) As SqliteCommand
             Dim sqlite As SqliteCommand = _Connection.CreateCommand()
             sqlite.CommandText = Command.CommandText
             For Each parameter As SqlParameter In Command.Parameters
-                Dim value As Object = If(parameter.Value, DBNull.Value)
-                sqlite.Parameters.AddWithValue(parameter.ParameterName, If(TypeOf value Is [Enum], Convert.ToInt32(value), value))
+                sqlite.Parameters.AddWithValue(parameter.ParameterName, If(parameter.Value, DBNull.Value))
             Next
             Return sqlite
         End Function
