@@ -1,6 +1,9 @@
 ''' <summary>
 ''' The start: does the host program's part for the security module and the licensing library.
-''' Usage: Example.exe [--licensing]
+''' Usage: Example.exe DATABASE-FILE KEY-SEED ADMIN-NAME ADMIN-PASSWORD, or Example.exe --licensing
+''' The security mode opens the SQLite database (a new file gets the schema), signs a user in through the
+''' login dialog (the built-in administrator has the given name and password) and writes each security
+''' audit event to standard output.
 ''' </summary>
 Module Program
 
@@ -8,9 +11,25 @@ Module Program
         If args.Contains("--licensing") Then
             Return LicensingMode.Run()
         End If
-        ' Until the security module builds whole, show how a permission with a restriction window decides.
-        Dim perm As New Permission(PermissionInfo.GrantedInfo, {New PermissionContext(New PermissionInfo(PermissionAction.Blocked), DaysOfWeek.Saturday Or DaysOfWeek.Sunday, TimeSpan.Zero, New TimeSpan(23, 59, 0), "*")})
-        Console.WriteLine("Permission now, on this workstation: " & perm.GetInfoForContext().Action.ToString())
+        If args.Length <> 4 Then
+            Console.Error.WriteLine("Usage: Example.exe DATABASE-FILE KEY-SEED ADMIN-NAME ADMIN-PASSWORD | --licensing")
+            Return 2
+        End If
+        Dim fileName As String = IO.Path.GetFullPath(args(0))
+        If Not IO.File.Exists(fileName) Then
+            Using schema As New IO.StreamReader(GetType(SecurityBasics).Assembly.GetManifestResourceStream("VelmeNex.ZennoRia.Security.SecuritySchema.sql"))
+                VelmeNex.ZennoRia.Data.DataSource.CreateDatabase(fileName, schema.ReadToEnd())
+            End Using
+        End If
+        VelmeNex.ZennoRia.Data.DataLayer.DataSources(SecurityBasics.SecurityDataSourceKey) = New VelmeNex.ZennoRia.Data.DataSource(fileName)
+        BusinessObjects.SFSPreferencesBO.RetrieveSecurityPreferences()
+        SecurityBasics.SetSecurityKeyAndVectorForUserAuthentication(args(1))
+        SecurityBasics.AdministratorUserName = args(2)
+        SecurityBasics.AdministratorPassword = args(3)
+        AddHandler SecurityBasics.SecurityAudit, Sub(sender, e) Console.WriteLine("Security audit: " & e.Action.ToString() & ": " & e.Description)
+
+        If Not Login.ShowLoginAndAuthUser(True) Then Return 1
+        Console.WriteLine("Signed in: " & BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.CurrentUser.UserPK))
         Return 0
     End Function
 
