@@ -17,8 +17,9 @@ Namespace VelmeNex.ZennoRia.Business
             Refresh()
         End Sub
 
-        ''' <summary>Shows the current row's values in the bound controls again.</summary>
+        ''' <summary>Shows the current row's values in the bound controls again; controls of a closed form drop out.</summary>
         Public Sub Refresh()
+            BoundControls.RemoveAll(Function(c) c.IsDisposed)
             For Each bound As Control In BoundControls.ToList()
                 ShowField(bound)
             Next
