@@ -18,6 +18,45 @@ Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f
         End Using
     End Sub
 
+    ''' <summary>Answers the message box that Show brings up with the named button (cmdOK, cmdCancel, cmdYes, cmdNo)
+    ''' and returns the message it showed.</summary>
+    Public Shared Function AnswerMessage(ByVal Show As Action, ByVal ButtonName As String) As String
+        Dim message As String = Nothing
+        Answer(Of VelmeNex.ZennoRia.Messaging.MessageForm)(Show, Sub(box)
+                                                                    message = box.Controls("lblMessage").Text
+                                                                    Click(box, ButtonName)
+                                                                End Sub)
+        Return message
+    End Function
+
+    ''' <summary>Types a text into the named control of the form.</summary>
+    Public Shared Sub Enter(ByVal Form As Form, ByVal ControlName As String, ByVal Text As String)
+        Form.Controls.Find(ControlName, True).Single().Text = Text
+    End Sub
+
+    ''' <summary>Lets the form's messages run until the condition holds, ten seconds at the most.</summary>
+    Public Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
+        Dim giveUp As Date = Date.Now.AddSeconds(10)
+        Do Until Condition() OrElse Date.Now > giveUp
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>The error mark that an error provider of the form shows at the named control, "" where there is none.</summary>
+    Public Shared Function ErrorText(ByVal Form As Form, ByVal ControlName As String) As String
+        Dim target As Control = Form.Controls.Find(ControlName, True).Single()
+        Dim formType As Type = Form.GetType()
+        Do While formType IsNot Nothing
+            For Each field As Reflection.FieldInfo In formType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly)
+                Dim provider As ErrorProvider = TryCast(field.GetValue(Form), ErrorProvider)
+                If provider IsNot Nothing AndAlso provider.GetError(target).Length > 0 Then Return provider.GetError(target)
+            Next
+            formType = formType.BaseType
+        Loop
+        Return String.Empty
+    End Function
+
     ''' <summary>Clicks the named button or link of the form, as the user does.</summary>
     Public Shared Sub Click(ByVal Form As Form, ByVal ControlName As String)
         Dim target As Control = Form.Controls.Find(ControlName, True).Single()
