@@ -9,9 +9,17 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         ''' <summary>The permission key a user needs to see this form.</summary>
         Public Property ViewSecurityKey As String
 
-        ''' <summary>Fills every business object of the form again (after another user signed in).</summary>
+        ''' <summary>Refreshes each of the form's business objects (the BusinessLayer components in the designer
+        ''' containers of the form's classes): its bound controls show its values again (after another user signed in).</summary>
         Public Sub RefreshBusinessObjects()
-            Throw New NotImplementedException("BaseForm.RefreshBusinessObjects: refilling the form's business objects after a new sign-in is issue 8.")
+            Dim formType As Type = Me.GetType()
+            Do Until formType Is GetType(BaseForm)
+                Dim container As IContainer = TryCast(formType.GetField("components", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)?.GetValue(Me), IContainer)
+                For Each businessObject As Business.BusinessLayer In If(container?.Components.OfType(Of Business.BusinessLayer)(), Enumerable.Empty(Of Business.BusinessLayer)())
+                    businessObject.Refresh()
+                Next
+                formType = formType.BaseType
+            Loop
         End Sub
 
     End Class
