@@ -16,12 +16,22 @@ Module Program
             Return 2
         End If
         Dim fileName As String = IO.Path.GetFullPath(args(0))
-        If Not IO.File.Exists(fileName) Then
+        Dim newDatabase As Boolean = Not IO.File.Exists(fileName)
+        If newDatabase Then
             Using schema As New IO.StreamReader(GetType(SecurityBasics).Assembly.GetManifestResourceStream("VelmeNex.ZennoRia.Security.SecuritySchema.sql"))
                 VelmeNex.ZennoRia.Data.DataSource.CreateDatabase(fileName, schema.ReadToEnd())
             End Using
         End If
         VelmeNex.ZennoRia.Data.DataLayer.DataSources(SecurityBasics.SecurityDataSourceKey) = New VelmeNex.ZennoRia.Data.DataSource(fileName)
+        If newDatabase Then
+            ' The host's own permission key: the one a user needs to see its window (SecurityDialog's ViewSecurityKey).
+            Dim windowKey As New BusinessObjects.SFSPermissionsBO()
+            windowKey.Add()
+            windowKey.pm_Key = "Security Editor"
+            windowKey.pm_Category = "Example"
+            windowKey.pm_Description = "See the security editor"
+            windowKey.Save()
+        End If
         BusinessObjects.SFSPreferencesBO.RetrieveSecurityPreferences()
         SecurityBasics.SetSecurityKeyAndVectorForUserAuthentication(args(1))
         SecurityBasics.AdministratorUserName = args(2)
@@ -30,6 +40,12 @@ Module Program
 
         If Not Login.ShowLoginAndAuthUser(True) Then Return 1
         Console.WriteLine("Signed in: " & BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.CurrentUser.UserPK))
+        ' The session locks when the user has been idle for his timeout, or at once when F12 is let go (the lock key
+        ' is a bare key code: one with Ctrl or Shift never matches); signing in again may be as another user.
+        AddHandler SessionLock.SessionTimeout, Sub(sender, e) Console.WriteLine("Session timed out")
+        AddHandler SessionLock.AfterSessionLock, Sub(sender, e) Console.WriteLine("Signed in again: " & BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.CurrentUser.UserPK))
+        SessionLock.SessionLockKey = System.Windows.Forms.Keys.F12
+        SessionLock.StartSessionMonitoring()
         Return 0
     End Function
 
