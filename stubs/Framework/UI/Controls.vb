@@ -2,7 +2,8 @@
 ' control it extends plus the properties the designer files set. StandardForm.OnLoad binds the controls
 ' that name a business object and a field (IFieldBound here, IBusinessBindable in the Security project;
 ' Business.BusinessLayer does the binding) and lets each control do its part of the load
-' (IParentFormLoading: its text by key, its own ParentFormLoading). List population waits for issues 9 and 10.
+' (IParentFormLoading: its text by key, its own ParentFormLoading). List population waits for issue 9; the
+' ComboBox is in ComboBox.vb, the CheckedTreeView in CheckedTreeView.vb.
 Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     ''' <summary>A control bound to a field of a business object (the members TimeSpanEditor implements).</summary>
@@ -119,34 +120,6 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         Private ReadOnly Property BindingProperty As String = "Value" Implements IFieldBound.BindingProperty
     End Class
 
-    ''' <summary>A drop-down list that fills itself from an enum (by type name) or a business object.</summary>
-    Public Class ComboBox
-        Inherits System.Windows.Forms.ComboBox
-        Implements IParentFormLoading
-
-        Public Event ParentFormLoading()
-        Public Event ListPopulating(ByVal e As UI.ListPopulatingEventArgs)
-
-        Public Property ParentContainer As ContainerControl
-        Public Property IgnoreManageReadOnlyState As Boolean
-        Public Property BusinessObjectEvaluated As Boolean
-        Public Property PopulationType As UI.ListPopulationType
-        Public Property PopulationEnumName As String
-        Public Property EnumSeparatePascalCase As Boolean
-        Public Property PopulationDataSourceSettings As UI.ListPopulationSettings
-        ''' <summary>An extra first item, e.g. "(none)" with value 0.</summary>
-        Public ReadOnly Property TopMostItem As New ComboBoxTopMostItem
-
-        Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
-            RaiseEvent ParentFormLoading()
-        End Sub
-    End Class
-
-    Public Class ComboBoxTopMostItem
-        Public Property TopMostDescription As String
-        Public Property TopMostValue As String
-    End Class
-
     ''' <summary>A list that fills itself from a business object, one item a row.</summary>
     Public Class ListView
         Inherits System.Windows.Forms.ListView
@@ -189,30 +162,6 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     Public Class RowPopulatingValue
         Public Property DisplayValue As String
-    End Class
-
-    ''' <summary>A tree with three-state check boxes: StateImageIndex 0 unchecked, 1 checked, 2 partly checked.</summary>
-    Public Class CheckedTreeView
-        Inherits System.Windows.Forms.TreeView
-
-        ''' <summary>Raised for each node whose state changed, cascaded nodes included.</summary>
-        Public Event NodeStateChanged(ByVal sender As Object, ByVal e As TreeNodeEventArgs)
-        ''' <summary>Raised once when a change and its cascade are done.</summary>
-        Public Event NodeStateChangingDone(ByVal sender As Object, ByVal e As EventArgs)
-
-        Public Sub SetNodeState(ByVal Node As TreeNode, ByVal Checked As Boolean)
-            Throw New NotImplementedException("CheckedTreeView.SetNodeState: the check states and their cascade are issue 10.")
-        End Sub
-    End Class
-
-    Public Class TreeNodeEventArgs
-        Inherits EventArgs
-
-        Public Sub New(ByVal Node As TreeNode)
-            Me.Node = Node
-        End Sub
-
-        Public ReadOnly Property Node As TreeNode
     End Class
 
     Public Class TabControl
