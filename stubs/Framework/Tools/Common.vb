@@ -24,16 +24,16 @@ Namespace VelmeNex.ZennoRia.Tools
             Return If(attr Is Nothing, field.Name, attr.DisplayValue)
         End Function
 
-        ''' <summary>One row a member: "Value" holds the member itself, "Display" its display text.</summary>
+        ''' <summary>One row a member: "Value" holds its number (as the database stores it), "Description" its display text.</summary>
         Public Shared Function BuildDataTableFromEnum(ByVal EnumType As Type, ByVal Order As System.Windows.Forms.SortOrder) As DataTable
             Dim table As New DataTable(EnumType.Name)
-            table.Columns.Add("Value", EnumType)
-            table.Columns.Add("Display", GetType(String))
+            table.Columns.Add("Value", [Enum].GetUnderlyingType(EnumType))
+            table.Columns.Add("Description", GetType(String))
             For Each member As [Enum] In [Enum].GetValues(EnumType)
-                table.Rows.Add(member, GetEnumDisplayValue(member))
+                table.Rows.Add(Convert.ChangeType(member, [Enum].GetUnderlyingType(EnumType)), GetEnumDisplayValue(member))
             Next
             If Order <> System.Windows.Forms.SortOrder.None Then
-                table.DefaultView.Sort = "Display" & If(Order = System.Windows.Forms.SortOrder.Descending, " DESC", " ASC")
+                table.DefaultView.Sort = "Description" & If(Order = System.Windows.Forms.SortOrder.Descending, " DESC", " ASC")
                 table = table.DefaultView.ToTable()
             End If
             Return table

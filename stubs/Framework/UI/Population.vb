@@ -1,5 +1,6 @@
 ' Stand-in for the framework's VelmeNex.ZennoRia.UI list-population settings, their enums and events,
-' which the ComboBox and ListView stand-ins (UI.Windows.Forms) carry.
+' which the ComboBox and ListView stand-ins (UI.Windows.Forms) carry; the settings fill the business
+' object a list shows.
 Namespace VelmeNex.ZennoRia.UI
 
     ''' <summary>How a ComboBox fills itself. The files use two names for each way.</summary>
@@ -44,6 +45,37 @@ Namespace VelmeNex.ZennoRia.UI
         Public Property FormatString As String
         Public Property DropDownFormatString As String
         Public Property ValueMember As String
+
+        ''' <summary>A new business object of BusinessObjectType, filled by the method MethodToExecute names
+        ''' ("Name;Type1,Type2") with these arguments, which the Populating handler may set or change.</summary>
+        Friend Function Fill(ByVal Populating As Action(Of ListPopulatingEventArgs), ByVal ParamArray Args() As Object) As Business.BusinessLayer
+            Dim method As String() = MethodToExecute.Split(";"c)
+            Dim types As Type() = If(method.Length > 1 AndAlso method(1).Length > 0, method(1).Split(","c).Select(Function(n) FindType(n.Trim())).ToArray(), New Type() {})
+            Dim e As New ListPopulatingEventArgs(types)
+            For i As Integer = 0 To Math.Min(Args.Length, types.Length) - 1
+                e.Parameters(i).Value = Args(i)
+            Next
+            Populating(e)
+            Dim businessObject As Business.BusinessLayer = DirectCast(Activator.CreateInstance(FindType(BusinessObjectType)), Business.BusinessLayer)
+            businessObject.GetType().GetMethod(method(0), types).Invoke(businessObject, e.Parameters.Select(Function(p) If(p.Value Is Nothing, Nothing, Convert.ChangeType(p.Value, p.ParameterType))).ToArray())
+            Return businessObject
+        End Function
+
+        ''' <summary>The DisplayFieldNames' values of the current row, for FormatString's placeholders.</summary>
+        Friend Function DisplayValues(ByVal Row As Business.BusinessLayer) As Object()
+            Return DisplayFieldNames.Select(Function(f) FieldValue(Row, f)).ToArray()
+        End Function
+
+        ''' <summary>A field of the current row: the business object's property of that name (in any case), else its column.</summary>
+        Friend Shared Function FieldValue(ByVal Row As Business.BusinessLayer, ByVal Field As String) As Object
+            Dim found As PropertyInfo = Row.GetType().GetProperty(Field, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            Return If(found Is Nothing, Row(Field), found.GetValue(Row))
+        End Function
+
+        ''' <summary>A type by its full name, in any loaded assembly.</summary>
+        Friend Shared Function FindType(ByVal Name As String) As Type
+            Return If(Type.GetType(Name), AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetType(Name)).First(Function(t) t IsNot Nothing))
+        End Function
     End Class
 
     Public Class ListViewPopulationSettings
