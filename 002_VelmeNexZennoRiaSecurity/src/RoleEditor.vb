@@ -113,7 +113,7 @@ Public Class RoleEditor
 		' Removing a row changes the collection being enumerated, so the loop must stop right
 		' after the single ReadOnly row is removed.
 		For Each row As DataRow In _ActionSourceNoReadOnly.Rows
-			If row("Value").Equals(PermissionAction.ReadOnly) Then
+			If CInt(row("Value")) = PermissionAction.ReadOnly Then
 				_ActionSourceNoReadOnly.Rows.Remove(row)
 				Exit For
 			End If

@@ -67,7 +67,7 @@ Public Class UserEditor
         ' Only the ReadOnly row is removed. Exit For is required because removing a row from the
         ' collection being enumerated would fail on the next iteration.
         For Each Row As DataRow In _ActionSourceNoReadOnly.Rows
-            If Row("Value").Equals(PermissionAction.ReadOnly) Then
+            If CInt(Row("Value")) = PermissionAction.ReadOnly Then
                 _ActionSourceNoReadOnly.Rows.Remove(Row)
                 Exit For
             End If

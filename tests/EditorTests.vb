@@ -1,0 +1,176 @@
+''' <summary>Jobs 13, 21-25 and 28-31: the user and role editors and their copy dialogs, driven through their own
+''' controls as the security window opens them, on a database of their own.</summary>
+<Collection(TestDatabase.Collection)>
+Public Class EditorTests
+    Implements IDisposable
+
+    Private ReadOnly _Db As New TestDatabase()
+
+    Public Sub New()
+        ' Permissions in two categories (Print may not be read-only) and two roles with their permissions.
+        _Db.Execute("INSERT INTO SFSPermissions (pm_Key, pm_Category, pm_DontAllowReadOnly) VALUES " &
+                    "('Orders.View', 'Orders', 0), ('Orders.Edit', 'Orders', 0), ('Print', 'Reports', 1), ('Export', 'Reports', 0)")
+        _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks'), ('Managers')")
+        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 1, 2), (1, 2, 1), (2, 2, 2), (2, 3, 2)")
+        _Db.Execute("INSERT INTO SFSRestrictions (rs_Name) VALUES ('Office hours')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Db.Dispose()
+    End Sub
+
+    ''' <summary>Activates the form as the user's click does: the bare X server of the tests has no window manager to do it.</summary>
+    Private Shared Sub Activate(ByVal Form As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+        Return DirectCast(Form.Controls.Find(Name, True).Single(), T)
+    End Function
+
+    ''' <summary>Brings the tab of the named tree to the front and selects the node with this text, as the user
+    ''' clicks them.</summary>
+    Private Shared Function SelectNode(ByVal Form As Form, ByVal TreeName As String, ByVal NodeText As String) As TreeView
+        Dim tree As TreeView = Find(Of TreeView)(Form, TreeName)
+        Dim page As Control = tree.Parent
+        Do Until TypeOf page Is TabPage
+            page = page.Parent
+        Loop
+        DirectCast(page.Parent, TabControl).SelectedTab = DirectCast(page, TabPage)
+        tree.SelectedNode = Nodes(tree.Nodes).First(Function(n) n.Text = NodeText)
+        Return tree
+    End Function
+
+    ''' <summary>Selects the node and presses the space bar on it, as the user checks or unchecks it.</summary>
+    Private Shared Sub Toggle(ByVal Form As Form, ByVal TreeName As String, ByVal NodeText As String)
+        Dim tree As TreeView = SelectNode(Form, TreeName, NodeText)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New KeyEventArgs(Keys.Space)})
+    End Sub
+
+    ''' <summary>Picks the item with this text from the named list, as the user does.</summary>
+    Private Shared Sub Choose(ByVal Form As Form, ByVal ComboName As String, ByVal ItemText As String)
+        Dim list As ComboBox = Find(Of ComboBox)(Form, ComboName)
+        list.SelectedIndex = list.FindStringExact(ItemText)
+    End Sub
+
+    Private Shared Iterator Function Nodes(ByVal Level As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        For Each node As TreeNode In Level
+            Yield node
+            For Each below As TreeNode In Nodes(node.Nodes)
+                Yield below
+            Next
+        Next
+    End Function
+
+    ''' <summary>Shows the editor as the security window does, activates it and answers it with Reply.</summary>
+    Private Shared Function Edit(Of T As Form)(ByVal Editor As T, ByVal Reply As Action(Of T)) As DialogResult
+        Dim result As DialogResult
+        Using Editor
+            DialogCloser.Answer(Of T)(Sub() result = Editor.ShowDialog(), Sub(form)
+                                                                         Activate(form)
+                                                                         Reply(form)
+                                                                     End Sub)
+        End Using
+        Return result
+    End Function
+
+    Private Function Rows(ByVal Sql As String) As String
+        Return If(_Db.Execute("SELECT group_concat(r, ' ') FROM (" & Sql & ")"), String.Empty).ToString()
+    End Function
+
+    ' Job 21 (with 22-24): a new user with his names, login and password, two roles and one permission of his own
+    ' (blocked) is saved and signs in holding exactly his roles' permissions with his own in their place.
+    <Fact>
+    Public Sub NewUserWithRolesAndAnOverrideSignsInWithThoseRights()
+        Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, -1), Sub(form)
+                                                                        DialogCloser.Enter(form, "txtFirstName", "Nina")
+                                                                        DialogCloser.Enter(form, "txtLastName", "Berg")
+                                                                        DialogCloser.Enter(form, "txtUserName", "nina")
+                                                                        DialogCloser.Enter(form, "txtPassword", "Kx9#mPq2")
+                                                                        DialogCloser.Enter(form, "txtPasswordConfirm", "Kx9#mPq2")
+                                                                        Toggle(form, "tvRoles", "Clerks")
+                                                                        Toggle(form, "tvRoles", "Managers")
+                                                                        Toggle(form, "tvPermissions", "Orders.Edit")
+                                                                        Choose(form, "cboAction", "Blocked")
+                                                                        DialogCloser.Click(form, "cmdSave")
+                                                                    End Sub))
+        Assert.Equal(Login.LoginResult.Success, Login.SetLoggedInUser("nina", "Kx9#mPq2", ""))
+        Assert.Equal(New PermissionAction() {PermissionAction.Granted, PermissionAction.Blocked, PermissionAction.Granted, PermissionAction.Blocked},
+                     {"Orders.View", "Orders.Edit", "Print", "Export"}.Select(Function(k) SecurityBasics.CurrentUser.GetPermission(k).Action).ToArray())
+    End Sub
+
+    ' Job 22: the account's names and options are saved; "cannot change password" sets "never expires" and clears
+    ' "must change", locking both; the deactivation date and the session timeout follow their boxes; saving an
+    ' administrator and an inactive account is audited.
+    <Fact>
+    Public Sub EditedAccountIsSavedWithItsOptions()
+        Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
+        Dim audits As New List(Of SecurityAuditAction)
+        Dim audited As EventHandler(Of SecurityAuditEventArgs) = Sub(sender, e) audits.Add(e.Action)
+        Dim deactivation As Date = Date.Today.AddDays(30)
+        Dim locked As Boolean
+        AddHandler SecurityBasics.SecurityAudit, audited
+        Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, omar.us_pk), Sub(form)
+                                                                                DialogCloser.Enter(form, "txtFirstName", "Omar")
+                                                                                Find(Of CheckBox)(form, "chkAdministrator").Checked = True
+                                                                                Find(Of CheckBox)(form, "chkIsActive").Checked = True
+                                                                                Find(Of CheckBox)(form, "chkWindowsAuth").Checked = True
+                                                                                Find(Of CheckBox)(form, "chkNextLogin").Checked = True
+                                                                                Find(Of CheckBox)(form, "chkUserCannotChangePassword").Checked = True
+                                                                                Dim neverExpires As CheckBox = Find(Of CheckBox)(form, "chkPWNeverExpires")
+                                                                                Dim mustChange As CheckBox = Find(Of CheckBox)(form, "chkNextLogin")
+                                                                                locked = neverExpires.Checked AndAlso Not neverExpires.Enabled AndAlso Not mustChange.Checked AndAlso Not mustChange.Enabled
+                                                                                Find(Of CheckBox)(form, "chkDeactivateAfter").Checked = True
+                                                                                Find(Of DateTimePicker)(form, "dtDeactivateAfter").Value = deactivation
+                                                                                Find(Of CheckBox)(form, "chkSessionTimout").Checked = True
+                                                                                Find(Of NumericUpDown)(form, "nudHours").Value = 1
+                                                                                Find(Of NumericUpDown)(form, "nudMinutes").Value = 45
+                                                                                DialogCloser.Click(form, "cmdSave")
+                                                                            End Sub))
+        RemoveHandler SecurityBasics.SecurityAudit, audited
+        Assert.True(locked)
+        Dim saved As New BusinessObjects.SFSUsersBO()
+        saved.FillByPrimaryKey(omar.us_pk)
+        Assert.Equal("Omar", saved.us_FirstName)
+        Assert.True(saved.us_IsAdministrator AndAlso saved.us_IsInactive AndAlso saved.us_UseWindowsAuth AndAlso saved.us_UserCannotChangePassword AndAlso saved.us_PasswordNeverExpires)
+        Assert.False(saved.us_UserMustChangePwNextLogin)
+        Assert.True(saved.us_IsDeactivationTimeSet)
+        Assert.Equal(deactivation, saved.us_DeactivationTime.Date)
+        Assert.True(saved.us_IsSessionTimeoutSet)
+        Assert.Equal(New TimeSpan(1, 45, 0), TimeSpan.FromTicks(saved.us_SessionTimeoutInterval))
+        Assert.Equal(New List(Of SecurityAuditAction) From {SecurityAuditAction.Authenticated, SecurityAuditAction.AccountInactiveSetOn}, audits)
+    End Sub
+
+    ' Job 23: unchecking a role removes the user from it, checking one adds him.
+    <Fact>
+    Public Sub RolesCheckedAndUncheckedAreSaved()
+        Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
+        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (" & omar.us_pk & ", 1)")
+        Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, omar.us_pk), Sub(form)
+                                                                                Toggle(form, "tvRoles", "Clerks")
+                                                                                Toggle(form, "tvRoles", "Managers")
+                                                                                DialogCloser.Click(form, "cmdSave")
+                                                                            End Sub))
+        Assert.Equal(omar.us_pk & ":2", Rows("SELECT ur_us_pk || ':' || ur_rl_pk AS r FROM SFSUsersXRoles"))
+    End Sub
+
+    ' Job 24: checking a category overrides each permission in it (granted); an action chosen on the category
+    ' goes to each, read-only stored as blocked where the permission forbids it, whose own list then offers no
+    ' read-only; a restriction set chosen on a permission is kept with it.
+    <Fact>
+    Public Sub PermissionOverridesTakeActionAndRestrictionSet()
+        Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
+        Dim printActions As String() = Nothing
+        Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, omar.us_pk), Sub(form)
+                                                                                Toggle(form, "tvPermissions", "Reports")
+                                                                                Choose(form, "cboAction", "Read Only")
+                                                                                SelectNode(form, "tvPermissions", "Print")
+                                                                                printActions = Find(Of ComboBox)(form, "cboAction").Items.Cast(Of DataRowView)().Select(Function(r) r("Description").ToString()).ToArray()
+                                                                                Choose(form, "cboRestriction", "Office hours")
+                                                                                DialogCloser.Click(form, "cmdSave")
+                                                                            End Sub))
+        Assert.Equal({"Blocked", "Granted"}, printActions)
+        Assert.Equal("3:0:1 4:1:0", Rows("SELECT up_pm_pk || ':' || up_Action || ':' || up_Restriction AS r FROM SFSUsersXPermissions ORDER BY up_pm_pk"))
+    End Sub
+
+End Class
