@@ -47,6 +47,15 @@ Public Class EditorTests
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New KeyEventArgs(Keys.Space)})
     End Sub
 
+    ''' <summary>Types a user's names, login and password (twice) into the user editor.</summary>
+    Private Shared Sub EnterAccount(ByVal Form As Form, ByVal First As String, ByVal Last As String, ByVal Login As String, ByVal Password As String)
+        DialogCloser.Enter(Form, "txtFirstName", First)
+        DialogCloser.Enter(Form, "txtLastName", Last)
+        DialogCloser.Enter(Form, "txtUserName", Login)
+        DialogCloser.Enter(Form, "txtPassword", Password)
+        DialogCloser.Enter(Form, "txtPasswordConfirm", Password)
+    End Sub
+
     ''' <summary>Picks the item with this text from the named list, as the user does.</summary>
     Private Shared Sub Choose(ByVal Form As Form, ByVal ComboName As String, ByVal ItemText As String)
         Dim list As ComboBox = Find(Of ComboBox)(Form, ComboName)
@@ -83,11 +92,7 @@ Public Class EditorTests
     <Fact>
     Public Sub NewUserWithRolesAndAnOverrideSignsInWithThoseRights()
         Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, -1), Sub(form)
-                                                                        DialogCloser.Enter(form, "txtFirstName", "Nina")
-                                                                        DialogCloser.Enter(form, "txtLastName", "Berg")
-                                                                        DialogCloser.Enter(form, "txtUserName", "nina")
-                                                                        DialogCloser.Enter(form, "txtPassword", "Kx9#mPq2")
-                                                                        DialogCloser.Enter(form, "txtPasswordConfirm", "Kx9#mPq2")
+                                                                        EnterAccount(form, "Nina", "Berg", "nina", "Kx9#mPq2")
                                                                         Toggle(form, "tvRoles", "Clerks")
                                                                         Toggle(form, "tvRoles", "Managers")
                                                                         Toggle(form, "tvPermissions", "Orders.Edit")
@@ -171,6 +176,156 @@ Public Class EditorTests
                                                                             End Sub))
         Assert.Equal({"Blocked", "Granted"}, printActions)
         Assert.Equal("3:0:1 4:1:0", Rows("SELECT up_pm_pk || ':' || up_Action || ':' || up_Restriction AS r FROM SFSUsersXPermissions ORDER BY up_pm_pk"))
+    End Sub
+
+    ' Job 22's checks: a login name already in use and an empty last name are refused, each with its text in the
+    ' alert and its mark at the box; the editor stays open and Cancel drops the changes.
+    <Fact>
+    Public Sub DuplicateLoginAndEmptyRequiredFieldAreRefused()
+        UserTests.SaveNewUser("omar", "Kx9#mPq2")
+        Dim alert As String = Nothing
+        Dim marks As String() = Nothing
+        Dim stayedOpen As Boolean
+        Assert.Equal(DialogResult.Cancel, Edit(New UserEditor(0, -1), Sub(form)
+                                                                            EnterAccount(form, "Omar", "", "OMAR", "Kx9#mPq2")
+                                                                            alert = DialogCloser.AnswerMessage(Sub() DialogCloser.Click(form, "cmdSave"), "cmdOK")
+                                                                            marks = {DialogCloser.ErrorText(form, "txtUserName"), DialogCloser.ErrorText(form, "txtLastName")}
+                                                                            stayedOpen = form.Visible
+                                                                            DialogCloser.Click(form, "cmdCancel")
+                                                                        End Sub))
+        Dim duplicate As String = "us_Username: " & LoginTests.Text("SFST_DuplicateEntry")
+        Dim required As String = "us_LastName: " & LoginTests.Text("SFSTText - ErrorProviderRequiredFieldDescKey")
+        Assert.Contains(duplicate, alert)
+        Assert.Contains(required, alert)
+        Assert.Equal({duplicate, required}, marks)
+        Assert.True(stayedOpen)
+        Assert.Equal("1", Rows("SELECT count(*) AS r FROM SFSUsers"))
+    End Sub
+
+    ' Job 13: the host's ValidateCallback gets the editor's business objects and its False keeps the user or role
+    ' unsaved and the editor open; the extended-information link hands the user's key to the host.
+    <Fact>
+    Public Sub HostCallbacksVetoSavesAndGetTheUser()
+        Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
+        Dim vetoed As New List(Of String)
+        Dim extended As Integer
+        SecurityBasics.ShowExtendedInformationLink = True
+        SecurityBasics.SetExtendedInformation = Sub(pk) extended = pk
+        UserEditor.ValidateCallback = Function(users, usersXRoles, roles, usersXPermissions, permissions, restrictions)
+                                          vetoed.Add(users.us_FirstName & usersXRoles.Count)
+                                          Return False
+                                      End Function
+        RoleEditor.ValidateCallback = Function(roles, rolesXPermissions, permissions, restrictions)
+                                          vetoed.Add(roles.rl_Role & rolesXPermissions.Count)
+                                          Return False
+                                      End Function
+        Try
+            Edit(New UserEditor(0, omar.us_pk), Sub(form)
+                                                    DialogCloser.Enter(form, "txtFirstName", "Omar")
+                                                    Toggle(form, "tvRoles", "Clerks")
+                                                    DialogCloser.Click(form, "cmdSave")
+                                                    If form.Visible Then DialogCloser.Click(form, "lnkExtendedInformation")
+                                                    DialogCloser.Click(form, "cmdCancel")
+                                                End Sub)
+            Edit(New RoleEditor(0, 1), Sub(form)
+                                           DialogCloser.Enter(form, "txtRole", "Cashiers")
+                                           DialogCloser.Click(form, "cmdSave")
+                                           If form.Visible Then DialogCloser.Click(form, "cmdCancel")
+                                       End Sub)
+        Finally
+            UserEditor.ValidateCallback = Nothing
+            RoleEditor.ValidateCallback = Nothing
+            SecurityBasics.ShowExtendedInformationLink = False
+            SecurityBasics.SetExtendedInformation = Nothing
+        End Try
+        Assert.Equal({"Omar1", "Cashiers2"}, vetoed)
+        Assert.Equal(omar.us_pk, extended)
+        Assert.Equal("omar - Clerks", Rows("SELECT (SELECT us_FirstName FROM SFSUsers) || ' - ' || (SELECT rl_Role FROM SFSRoles WHERE rl_pk = 1) AS r"))
+        Assert.Equal("", Rows("SELECT ur_pk AS r FROM SFSUsersXRoles"))
+    End Sub
+
+    ' Jobs 28 and 30: a new role with a granted permission, a category chosen read-only (stored blocked for the
+    ' permission that forbids it) and a restriction set on one permission is saved with them.
+    <Fact>
+    Public Sub NewRoleIsSavedWithItsPermissions()
+        Assert.Equal(DialogResult.OK, Edit(New RoleEditor(0, -1), Sub(form)
+                                                                        DialogCloser.Enter(form, "txtRole", "Auditors")
+                                                                        DialogCloser.Enter(form, "txtRoleDescription", "Read the books")
+                                                                        Toggle(form, "tvPermissions", "Orders.View")
+                                                                        Toggle(form, "tvPermissions", "Reports")
+                                                                        Choose(form, "cboAction", "Read Only")
+                                                                        SelectNode(form, "tvPermissions", "Export")
+                                                                        Choose(form, "cboRestriction", "Office hours")
+                                                                        DialogCloser.Click(form, "cmdSave")
+                                                                    End Sub))
+        Assert.Equal("Auditors: Read the books", Rows("SELECT rl_Role || ': ' || rl_Description AS r FROM SFSRoles WHERE rl_pk = 3"))
+        Assert.Equal("1:2:0 3:0:0 4:1:1", Rows("SELECT rp_pm_pk || ':' || rp_Action || ':' || rp_Restriction AS r FROM SFSRolesXPermissions WHERE rp_rl_pk = 3 ORDER BY rp_pm_pk"))
+    End Sub
+
+    ' Job 29: a role renamed to another role's name is refused with its text; renamed anew it is saved, and
+    ' unchecking a permission takes it from the role.
+    <Fact>
+    Public Sub EditedRoleIsSavedUnlessItsNameIsTaken()
+        Dim alert As String = Nothing
+        Assert.Equal(DialogResult.OK, Edit(New RoleEditor(0, 1), Sub(form)
+                                                                       DialogCloser.Enter(form, "txtRole", "managers")
+                                                                       alert = DialogCloser.AnswerMessage(Sub() DialogCloser.Click(form, "cmdSave"), "cmdOK")
+                                                                       DialogCloser.Enter(form, "txtRole", "Senior clerks")
+                                                                       Toggle(form, "tvPermissions", "Orders.Edit")
+                                                                       DialogCloser.Click(form, "cmdSave")
+                                                                   End Sub))
+        Assert.Contains("rl_Role: " & LoginTests.Text("SFST_DuplicateEntry"), alert)
+        Assert.Equal("Senior clerks", Rows("SELECT rl_Role AS r FROM SFSRoles WHERE rl_pk = 1"))
+        Assert.Equal("1", Rows("SELECT rp_pm_pk AS r FROM SFSRolesXPermissions WHERE rp_rl_pk = 1"))
+    End Sub
+
+    ' Job 25: a user's options, roles and own permissions are copied to a new user (with his own names, login
+    ' and password) and to an existing one, whose own roles and permissions they replace.
+    <Fact>
+    Public Sub UserSettingsAreCopiedToNewAndExistingUsers()
+        Dim source As BusinessObjects.SFSUsersBO = UserTests.NewUser("omar", "Kx9#mPq2")
+        source.us_UserMustChangePwNextLogin = True
+        source.us_IsSessionTimeoutSet = True
+        source.us_SessionTimeoutInterval = TimeSpan.FromMinutes(5).Ticks
+        Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, source.Save())
+        Dim target As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("lena", "Wq7$zLr4")
+        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (1, 1), (1, 2), (2, 1)")
+        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action, up_Restriction) VALUES (1, 4, 1, 1), (2, 3, 2, 0)")
+        Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, 1, -1, True), Sub(form)
+                                                                                 EnterAccount(form, "Nina", "Berg", "nina", "Zt5&vBn8")
+                                                                                 DialogCloser.Click(form, "cmdSave")
+                                                                             End Sub))
+        Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, 1, 2, True), Sub(form) DialogCloser.Click(form, "cmdSave")))
+        Assert.Equal("2:1 2:2 3:1 3:2", Rows("SELECT ur_us_pk || ':' || ur_rl_pk AS r FROM SFSUsersXRoles WHERE ur_us_pk > 1 ORDER BY 1"))
+        Assert.Equal("2:4:1:1 3:4:1:1", Rows("SELECT up_us_pk || ':' || up_pm_pk || ':' || up_Action || ':' || up_Restriction AS r FROM SFSUsersXPermissions WHERE up_us_pk > 1 ORDER BY 1"))
+        For Each name As String In {"lena", "nina"}
+            Dim copy As New BusinessObjects.SFSUsersBO()
+            copy.FillByUserName(name)
+            Assert.True(copy.us_UserMustChangePwNextLogin AndAlso copy.us_IsSessionTimeoutSet)
+            Assert.Equal(TimeSpan.FromMinutes(5).Ticks, copy.us_SessionTimeoutInterval)
+        Next
+        Assert.Equal(Login.LoginResult.Success, Login.AuthenticateUser("lena", "Wq7$zLr4", "", Nothing))
+    End Sub
+
+    ' Job 31: a role's permissions are copied to a new role and to an existing one (replacing its own), where a
+    ' copied permission that forbids read-only is offered no read-only and stored blocked when its category is.
+    <Fact>
+    Public Sub RoleSettingsAreCopiedToNewAndExistingRoles()
+        Assert.Equal(DialogResult.OK, Edit(New RoleEditor(0, 2, -1, True), Sub(form)
+                                                                                 DialogCloser.Enter(form, "txtRole", "Deputies")
+                                                                                 DialogCloser.Click(form, "cmdSave")
+                                                                             End Sub))
+        Dim printActions As Integer
+        Assert.Equal(DialogResult.OK, Edit(New RoleEditor(0, 2, 1, True), Sub(form)
+                                                                                SelectNode(form, "tvPermissions", "Print")
+                                                                                printActions = Find(Of ComboBox)(form, "cboAction").Items.Count
+                                                                                SelectNode(form, "tvPermissions", "Reports")
+                                                                                Choose(form, "cboAction", "Read Only")
+                                                                                DialogCloser.Click(form, "cmdSave")
+                                                                            End Sub))
+        Assert.Equal(2, printActions)
+        Assert.Equal("1:2:2 1:3:0 3:2:2 3:3:2", Rows("SELECT rp_rl_pk || ':' || rp_pm_pk || ':' || rp_Action AS r FROM SFSRolesXPermissions WHERE rp_rl_pk <> 2 ORDER BY 1"))
+        Assert.Equal("Clerks Deputies", Rows("SELECT rl_Role AS r FROM SFSRoles WHERE rl_pk <> 2 ORDER BY rl_pk"))
     End Sub
 
 End Class

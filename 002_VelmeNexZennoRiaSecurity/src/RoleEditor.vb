@@ -657,8 +657,8 @@ Public Class RoleEditor
 
 	Private Sub PermissionsBO_ParentFormLoading() Handles PermissionsBO.ParentFormLoading
 
-		' In copy mode the rows built in the constructor must survive, so the fill is skipped.
-		If Not _IsCopy Then
+		' The permission list is read in every mode: the rows a copy builds are in RolesXPermissionsBO.
+		If PermissionsBO.IsEmpty Then
 			PermissionsBO.FillAll(_ProjectPK)
 		End If
 
