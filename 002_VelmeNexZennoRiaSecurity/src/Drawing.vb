@@ -153,7 +153,7 @@ Public Class Drawing
       Canvas.DrawLine(Pens.Black, PictureLeft, y, PictureLeft + 264, y)
     Next
 
-    For i As Integer = 0 To 13
+    For i As Integer = 0 To 12
       Dim x As Integer = PictureLeft + (i * PictureHourWidth * 2)
       ' Columns are 22 pixels wide, about two hours each. Lines run from the grid top (13) to the
       ' bottom of the seventh row (91 + 13 = 104).
@@ -276,7 +276,7 @@ Public Class Drawing
     ' Draw the day labels
     For i As Integer = 0 To 6
 
-      label = GetShortDowString(i)
+      label = GetShortDowString((i - System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek + 7) Mod 7)
 
       Canvas.DrawString(label, absFont, Brushes.Black, dayX, PictureTop + labelPad + (i * 13))
     Next

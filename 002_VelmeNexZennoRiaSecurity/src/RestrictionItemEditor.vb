@@ -24,7 +24,7 @@ Public Class RestrictionItemEditor
 
         nudStartHours.Value = RestrictionItems.StartHour
         nudStartMinutes.Value = RestrictionItems.StartMinutes
-        nudEndHours.Value = RestrictionItems.EndHour
+        nudEndHours.Value = RestrictionItems.EndHour Mod 24
         nudEndMinutes.Value = RestrictionItems.EndMinutes
 
         cboAction.SelectedValue = RestrictionItems.ri_Action
