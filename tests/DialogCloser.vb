@@ -1,3 +1,7 @@
+' Under Mono a WinForms timer may tick in another thread's message loop, where a dialog test's timer misses its
+' own dialog (seen with two dialog tests at once): the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Answers a modal dialog in a test as its user would. A WinForms timer starts on the test's thread before the
 ''' dialog is shown; the dialog's message loop makes it tick, and the first tick that finds a visible form of
