@@ -30,8 +30,8 @@ Public Class RestrictionTests
         Return result
     End Function
 
-    ''' <summary>Sets the item editor's days, start and end (hh:mm) and workstation.</summary>
-    Private Shared Sub FillItem(ByVal Item As RestrictionItemEditor, ByVal Days As DaysOfWeek, ByVal Start As String, ByVal [End] As String, ByVal Workstation As String)
+    ''' <summary>Sets the item editor's days, start and end (hh:mm), workstation and action.</summary>
+    Private Shared Sub FillItem(ByVal Item As RestrictionItemEditor, ByVal Days As DaysOfWeek, ByVal Start As String, ByVal [End] As String, ByVal Workstation As String, Optional ByVal Action As PermissionAction = PermissionAction.Blocked)
         For Each day As DayOfWeek In [Enum].GetValues(GetType(DayOfWeek))
             Find(Of CheckBox)(Item, "ck" & day.ToString().Substring(0, 3)).Checked = (Days And (1 << day)) <> 0
         Next
@@ -42,6 +42,7 @@ Public Class RestrictionTests
         Find(Of NumericUpDown)(Item, "nudEndHours").Value = endTime.Hours
         Find(Of NumericUpDown)(Item, "nudEndMinutes").Value = endTime.Minutes
         DialogCloser.Enter(Item, "txtWorkstation", Workstation)
+        Find(Of ComboBox)(Item, "cboAction").SelectedValue = CInt(Action)
     End Sub
 
     ''' <summary>Opens the item editor with the set editor's button (Add, or Edit on list row Row), lets Work fill it
@@ -60,8 +61,8 @@ Public Class RestrictionTests
         Return marks
     End Function
 
-    Private Shared Function AddItem(ByVal Editor As RestrictionEditor, ByVal Days As DaysOfWeek, ByVal Start As String, ByVal [End] As String, ByVal Workstation As String) As String
-        Return AnswerItem(Editor, -1, Sub(item) FillItem(item, Days, Start, [End], Workstation))
+    Private Shared Function AddItem(ByVal Editor As RestrictionEditor, ByVal Days As DaysOfWeek, ByVal Start As String, ByVal [End] As String, ByVal Workstation As String, Optional ByVal Action As PermissionAction = PermissionAction.Blocked) As String
+        Return AnswerItem(Editor, -1, Sub(item) FillItem(item, Days, Start, [End], Workstation, Action))
     End Function
 
     ''' <summary>The list's rows as the set editor shows them: days, start, end, workstation, action.</summary>
@@ -95,7 +96,7 @@ Public Class RestrictionTests
     End Function
 
     ' Job 38: a new set gets a name, a description and two items: the defaults (Monday to Friday, 08:00-17:00, blocked)
-    ' with an empty workstation, kept as "*", and Saturday from 09:00 to midnight on the wildcard workstation "LAB-*".
+    ' with an empty workstation, kept as "*", and Saturday from 09:00 to midnight on the wildcard workstation "LAB-*", granted.
     ' The list shows both; Save stores the set and its items under its new key.
     <Fact>
     Public Sub AddedSetIsStoredWithItsItems()
@@ -105,22 +106,22 @@ Public Class RestrictionTests
         Dim pk As Integer = NewSet("Office hours", Sub(editor)
                                                        DialogCloser.Enter(editor, "txtDescription", "Weekdays only")
                                                        marks = AnswerItem(editor, -1, Sub(item) titleShown = Title(item))
-                                                       marks &= AddItem(editor, DaysOfWeek.Saturday, "09:00", "00:00", "LAB-*")
+                                                       marks &= AddItem(editor, DaysOfWeek.Saturday, "09:00", "00:00", "LAB-*", PermissionAction.Granted)
                                                        shown = Listed(editor)
                                                    End Sub)
         Assert.Equal("Add New Restriction Item", titleShown)
         Assert.Equal("", marks)
-        Assert.Equal({"Mon Tue Wed Thu Fri 08:00 17:00 * Blocked", "Sat 09:00 24:00 LAB-* Blocked"}, shown)
+        Assert.Equal({"Mon Tue Wed Thu Fri 08:00 17:00 * Blocked", "Sat 09:00 24:00 LAB-* Granted"}, shown)
         Assert.Equal("Office hours|Weekdays only|0", _Db.Execute("SELECT rs_Name || '|' || rs_Description || '|' || rs_sproj_pk FROM SFSRestrictions WHERE rs_pk = " & pk))
-        Assert.Equal("62 480-1020 * 0; 64 540-1440 LAB-* 0", Stored(pk))
+        Assert.Equal("62 480-1020 * 0; 64 540-1440 LAB-* 2", Stored(pk))
     End Sub
 
-    ' Job 39: the stored set opens with its name and items; an item that ends at midnight reopens showing 00:00 and is
-    ' edited; another is deleted; the set is renamed. Save stores all of it under the same key.
+    ' Job 39: the stored set opens with its name and items; a read-only item that ends at midnight reopens showing 00:00
+    ' and its action, and gets another workstation; another item is deleted; the set is renamed. Save stores all of it.
     <Fact>
     Public Sub EditedSetStoresItsChanges()
         Dim pk As Integer = NewSet("Late shift", Sub(editor)
-                                                     AddItem(editor, Weekdays, "18:00", "00:00", "*")
+                                                     AddItem(editor, Weekdays, "18:00", "00:00", "*", PermissionAction.ReadOnly)
                                                      AddItem(editor, DaysOfWeek.Sunday, "08:00", "12:00", "*")
                                                  End Sub)
         Dim endShown As Decimal = -1
@@ -142,7 +143,7 @@ Public Class RestrictionTests
         Assert.Equal(0, endShown)
         Assert.Equal("Edit Restriction Item", titleShown)
         Assert.Equal(pk, KeyOf("Evenings"))
-        Assert.Equal("62 1080-1440 PC-? 0", Stored(pk))
+        Assert.Equal("62 1080-1440 PC-? 1", Stored(pk))
     End Sub
 
     ' Job 40: a copy opens with the source's items and no name; saved under a name of its own it is a new set with
