@@ -47,13 +47,13 @@ Public Class EditorTests
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New KeyEventArgs(Keys.Space)})
     End Sub
 
-    ''' <summary>Types a user's names, login and password (twice) into the user editor.</summary>
+    ''' <summary>Types a user's names, login and password (twice) into the user editor's boxes, which are open to typing.</summary>
     Private Shared Sub EnterAccount(ByVal Form As Form, ByVal First As String, ByVal Last As String, ByVal Login As String, ByVal Password As String)
-        DialogCloser.Enter(Form, "txtFirstName", First)
-        DialogCloser.Enter(Form, "txtLastName", Last)
-        DialogCloser.Enter(Form, "txtUserName", Login)
-        DialogCloser.Enter(Form, "txtPassword", Password)
-        DialogCloser.Enter(Form, "txtPasswordConfirm", Password)
+        For Each box As KeyValuePair(Of String, String) In New Dictionary(Of String, String) From {
+                {"txtFirstName", First}, {"txtLastName", Last}, {"txtUserName", Login}, {"txtPassword", Password}, {"txtPasswordConfirm", Password}}
+            Assert.True(Find(Of TextBox)(Form, box.Key).Enabled)
+            DialogCloser.Enter(Form, box.Key, box.Value)
+        Next
     End Sub
 
     ''' <summary>Picks the item with this text from the named list, as the user does.</summary>

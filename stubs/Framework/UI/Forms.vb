@@ -58,8 +58,8 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         End Property
 
         ''' <summary>Raises ParentFormLoading on the form's business objects, then each control does its part
-        ''' (text by key, its own ParentFormLoading) and a bound control shows its field; then the Load
-        ''' handlers run.</summary>
+        ''' (text by key, its own ParentFormLoading) and a bound control shows its field (enabled while the
+        ''' field can be edited); then the Load handlers run.</summary>
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             For Each businessObject As Business.BusinessLayer In FormBusinessObjects()
                 businessObject.OnParentFormLoading()
@@ -69,11 +69,20 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
                 If businessObject IsNot Nothing Then
                     businessObject.AddToListOfBoundControls(child)
                     businessObject.ShowField(child)
+                    If businessObject.EditingState <> Business.BusinessEditingState.Browsing AndAlso FollowsEditingState(child) Then child.Enabled = True
                 End If
                 TryCast(child, IParentFormLoading)?.OnParentFormLoading()
             Next
             MyBase.OnLoad(e)
         End Sub
+
+        ''' <summary>A bound control is enabled while its business object is added or edited, unless its
+        ''' IgnoreManageReadOnlyState (TimeSpanEditor: IgnoreManageUIReadOnlyState) opts it out.</summary>
+        Private Shared Function FollowsEditingState(ByVal Bound As Control) As Boolean
+            Dim properties As PropertyDescriptorCollection = TypeDescriptor.GetProperties(Bound)
+            Dim optOut As PropertyDescriptor = If(properties("IgnoreManageReadOnlyState"), properties("IgnoreManageUIReadOnlyState"))
+            Return optOut Is Nothing OrElse Not CBool(optOut.GetValue(Bound))
+        End Function
 
         ''' <summary>Saves the primary business object, then its children (ParentBusinessObject); the first
         ''' one that fails shows its broken rules and stops the save.</summary>
