@@ -13,6 +13,9 @@ Public Class EditorTests
         _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks'), ('Managers')")
         _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 1, 2), (1, 2, 1), (2, 2, 2), (2, 3, 2)")
         _Db.Execute("INSERT INTO SFSRestrictions (rs_Name) VALUES ('Office hours')")
+        ' The security window that opens the editors shows them restriction sets (its flags are shared).
+        Using New SecurityDialog(True, True)
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -56,9 +59,10 @@ Public Class EditorTests
         Next
     End Sub
 
-    ''' <summary>Picks the item with this text from the named list, as the user does.</summary>
+    ''' <summary>Picks the item with this text from the named list, open to the user, as he does.</summary>
     Private Shared Sub Choose(ByVal Form As Form, ByVal ComboName As String, ByVal ItemText As String)
         Dim list As ComboBox = Find(Of ComboBox)(Form, ComboName)
+        Assert.True(list.Enabled)
         list.SelectedIndex = list.FindStringExact(ItemText)
     End Sub
 
