@@ -206,6 +206,18 @@ Public Class EditorTests
         Assert.Equal("1", Rows("SELECT count(*) AS r FROM SFSUsers"))
     End Sub
 
+    ' Job 22, on opening: a user whose stored data fails its check is not edited: the editor says so and closes.
+    <Fact>
+    Public Sub CorruptedUserIsNotOpened()
+        UserTests.SaveNewUser("omar", "Kx9#mPq2")
+        _Db.Execute("UPDATE SFSUsers SET us_Username = 'omer'")
+        Dim message As String = Nothing
+        Using editor As New UserEditor(0, 1)
+            message = DialogCloser.AnswerMessage(Sub() Assert.Equal(DialogResult.Cancel, editor.ShowDialog()), "cmdOK")
+        End Using
+        Assert.Equal(LoginTests.Text("SFSM_PasswordAuthenticationFailed"), message)
+    End Sub
+
     ' Job 13: the host's ValidateCallback gets the editor's business objects and its False keeps the user or role
     ' unsaved and the editor open; the extended-information link hands the user's key to the host.
     <Fact>
