@@ -62,11 +62,12 @@ Public Class RoleCopyDialog
 
     ''' <summary>
     ''' Both radio buttons share one group box, so checking this one unchecks rdoCreateNew, whose
-    ''' handler updates the OK button.
+    ''' handler updates the OK button; a role still highlighted from before is the destination again.
     ''' </summary>
     Private Sub rdoCopyExisting_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoCopyExisting.CheckedChanged
         'Set the relevant controls
         lvRoles.Enabled = rdoCopyExisting.Checked
+        If rdoCopyExisting.Checked Then lvRoles_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub rdoCreateNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoCreateNew.CheckedChanged

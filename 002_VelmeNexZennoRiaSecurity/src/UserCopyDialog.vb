@@ -91,6 +91,8 @@ Public Class UserCopyDialog
 
     Private Sub rdoCopyExisting_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdoCopyExisting.CheckedChanged
         lvUsers.Enabled = rdoCopyExisting.Checked
+        ' A user still highlighted from before "Create new" is the destination again.
+        If rdoCopyExisting.Checked Then lvUsers_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub rdoCreateNew_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdoCreateNew.CheckedChanged
