@@ -2,7 +2,8 @@
 ' control it extends plus the properties the designer files set. StandardForm.OnLoad binds the controls
 ' that name a business object and a field (IFieldBound here, IBusinessBindable in the Security project;
 ' Business.BusinessLayer does the binding) and lets each control do its part of the load
-' (IParentFormLoading: its text by key, its own ParentFormLoading). List population waits for issues 9 and 10.
+' (IParentFormLoading: its text by key, its own ParentFormLoading). List population waits for issue 10;
+' the ListView is in ListView.vb.
 Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
     ''' <summary>A control bound to a field of a business object (the members TimeSpanEditor implements).</summary>
@@ -145,50 +146,6 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
     Public Class ComboBoxTopMostItem
         Public Property TopMostDescription As String
         Public Property TopMostValue As String
-    End Class
-
-    ''' <summary>A list that fills itself from a business object, one item a row.</summary>
-    Public Class ListView
-        Inherits System.Windows.Forms.ListView
-
-        Public Event ListPopulating(ByVal e As UI.ListPopulatingEventArgs)
-        Public Event RowPopulating(ByVal e As RowPopulatingEventArgs)
-
-        Public Property ParentContainer As ContainerControl
-        Public Property PopulationDataSourceSettings As UI.ListViewPopulationSettings
-        Public Property PopulateOnFormLoad As UI.PopulateOnLoadOptions
-
-        ''' <summary>Calls the settings' fill method with these arguments and fills the items again.</summary>
-        Public Sub Requery(ByVal ParamArray Args() As Object)
-            Throw New NotImplementedException("ListView.Requery: populating the list from a business object is issue 9.")
-        End Sub
-    End Class
-
-    ''' <summary>One row being added to a ListView: its business object (positioned on the row), image and column texts.</summary>
-    Public Class RowPopulatingEventArgs
-        Inherits EventArgs
-
-        Public Sub New(ByVal BusinessObject As Business.BusinessLayer, ByVal Values As RowPopulatingValues)
-            Me.BusinessObject = BusinessObject
-            Me.Values = Values
-        End Sub
-
-        Public ReadOnly Property BusinessObject As Business.BusinessLayer
-        Public ReadOnly Property Values As RowPopulatingValues
-        Public Property ImageKey As String
-    End Class
-
-    Public Class RowPopulatingValues
-        Inherits List(Of RowPopulatingValue)
-
-        ''' <summary>The value of a list column (0 is the first column).</summary>
-        Public Function ItemByColumnIndex(ByVal ColumnIndex As Integer) As RowPopulatingValue
-            Return Me(ColumnIndex)
-        End Function
-    End Class
-
-    Public Class RowPopulatingValue
-        Public Property DisplayValue As String
     End Class
 
     ''' <summary>A tree with three-state check boxes: StateImageIndex 0 unchecked, 1 checked, 2 partly checked.</summary>
