@@ -373,7 +373,7 @@ Partial Public Class SecurityDialog
             If frmRoleCopyDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Using frmRole As New RoleEditor(_ProjectPK, _CurrentSecurityItem.pkValue, frmRoleCopyDialog.SelectedRolePK, True)
                     If frmRole.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                        _CurrentSecurityItem = New SecurityItem(NodeType.UsersChild, frmRole.RolePK)
+                        _CurrentSecurityItem = New SecurityItem(NodeType.RolesChild, frmRole.RolePK)
                         ' The detail list is requeried for the new role before the tree is
                         ' rebuilt.
                         lvDetail_Requery(frmRole.RolePK)

@@ -171,6 +171,7 @@ Partial Public Class SecurityDialog
 		' Starting at 0 assumes no user has primary key 0. A first row with us_pk 0 would take
 		' the Else branch while ParentNode is still Nothing.
 		Dim currentID As Integer = 0
+		Dim UserAction As Integer
 		Dim RoleText As String = Localization.RetrieveTextValue("SFSTLabel - Role:") & " "
 		Dim userOverrideString As String = Localization.RetrieveTextValue("SFSTText - User Override")
 
@@ -180,10 +181,10 @@ Partial Public Class SecurityDialog
 		Using UsersBO As New SFSUsersBO
 
 			UsersBO.FillByPermissionForRoles(_CurrentSecurityItem.pkValue)
+			UsersBO.Sort = "us_pk, rl_Role"
 
-			' Role rows must arrive grouped by us_pk. One user's roles split across
-			' non-adjacent rows would produce a second parent node, and only the first would
-			' reach UsersDict.
+			' The fill orders the rows by role; sorted by us_pk, each user's roles are adjacent
+			' and make one parent node, which shows the highest action of them (UserAction).
 			If UsersBO.MoveFirst Then
 				Do
 					If currentID <> UsersBO.us_pk Then
@@ -198,7 +199,7 @@ Partial Public Class SecurityDialog
 						ChildNode = CreatePermissionNode(RoleText & GetLocalizationText(CStr(UsersBO("rl_Role")), CStr(UsersBO("rl_Role"))), UsersBO, False)
 						ParentNode.Nodes.Add(ChildNode)
 
-						Dim AssignedAction As Integer = CInt(UsersBO("rp_Action"))
+						UserAction = CInt(UsersBO("rp_Action"))
 
 						currentID = UsersBO.us_pk
 
@@ -208,7 +209,8 @@ Partial Public Class SecurityDialog
 
 						Dim AssignedAction As Integer = CInt(UsersBO("rp_Action"))
 
-						If AssignedAction > currentID Then
+						If AssignedAction > UserAction Then
+							UserAction = AssignedAction
 							ParentNode.ToolTipText = ChildNode.ToolTipText
 							ParentNode.ImageKey = ChildNode.ImageKey
 							ParentNode.SelectedImageKey = ChildNode.SelectedImageKey
@@ -380,13 +382,13 @@ Partial Public Class SecurityDialog
 					If CurrentUser.Equals(PermissionsBO.us_pk) = False Then
 						R = New TreeNode(PermissionsBO.us_FullName)
 						' A user row that fails validation still appears in the tree, but with
-						' the "Invalid User" icon.
+						' the "User Bad" icon.
 						If PermissionsBO.IsDataValid() Then
 							R.ImageKey = "User"
 							R.SelectedImageKey = "User"
 						Else
-							R.ImageKey = "Invalid User"
-							R.SelectedImageKey = "Invalid User"
+							R.ImageKey = "User Bad"
+							R.SelectedImageKey = "User Bad"
 						End If
 						tvRestrictionUsers.Nodes.Add(R)
 
@@ -554,8 +556,8 @@ Partial Public Class SecurityDialog
 		NodeMain.ImageKey = "Permissions"
 		NodeMain.SelectedImageKey = "Permissions"
 
-		' Category and permission keys are the localized display texts used when the nodes
-		' were added to the dictionary.
+		' Category and permission keys are the stored (not localized) values the inherited and
+		' overridden branches added, so an override replaces the inherited entry.
 		For Each NodeKey As String In _CombinedPermissions.Keys
 			NodeMain2 = New TreeNode(GetLocalizationText(NodeKey, NodeKey))
 			NodeMain2.ImageKey = "Permission Category"
@@ -624,7 +626,7 @@ Partial Public Class SecurityDialog
 				If PermissionsBO.pm_Key.Equals(CurrentPermission) = False Then
 					If NodeMain4 Is Nothing = False Then
 						NodeMain3.Nodes.Add(NodeMain4)
-						AddNodeToDictionary(NodeMain3.Text, NodeMain4.Text, NodeMain4)
+						AddNodeToDictionary(CurrentCategory, CurrentPermission, NodeMain4)
 					End If
 				End If
 
@@ -644,6 +646,7 @@ Partial Public Class SecurityDialog
 
 				ElseIf ActionIsHigher(CType(PermissionsBO("rp_Action"), PermissionAction), AssignedAction) Then
 					NodeMain4 = CreatePermissionNode(GetLocalizationText(PermissionsBO.pm_Key, PermissionsBO.pm_Key), PermissionsBO, False)
+					AssignedAction = CType(PermissionsBO("rp_Action"), PermissionAction)
 				End If
 
 			Loop While PermissionsBO.MoveNext
@@ -651,7 +654,7 @@ Partial Public Class SecurityDialog
 			' Attaches the last pending permission, which the loop never reaches. Rows must be
 			' grouped by category and then by key.
 			NodeMain3.Nodes.Add(NodeMain4)
-			AddNodeToDictionary(NodeMain3.Text, NodeMain4.Text, NodeMain4)
+			AddNodeToDictionary(CurrentCategory, CurrentPermission, NodeMain4)
 		Else
 			NodeMain2 = New TreeNode(_None)
 			NodeMain2.ImageKey = "Permission"
@@ -684,7 +687,7 @@ Partial Public Class SecurityDialog
 
 				NodeMain.Nodes.Add(ParentNode)
 
-				LoadUserPermissionsOverridenChildren(ParentNode, ParentNode.Text, PermissionsBO)
+				LoadUserPermissionsOverridenChildren(ParentNode, CategoriesBO.pm_Category, PermissionsBO)
 			Loop While CategoriesBO.MoveNext
 		Else
 			ParentNode = New TreeNode
