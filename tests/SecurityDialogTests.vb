@@ -212,4 +212,198 @@ Public Class SecurityDialogTests
                       "Tester, alice [Blocked]", "  " & role & "Managers [Blocked]", "Tester, dave [Blocked]", "  " & role & "Managers [Blocked]"}, Nodes("tvPermissionsUsers"))
     End Sub
 
+    ' Job 37: a restriction set's workstations ("*" added) and weekly picture, the role and user permissions that use
+    ' it; a user whose data is corrupted shows the corrupted-user image there.
+    <Fact>
+    Public Sub RestrictionPaneShowsWorkstationsPictureAndWhoUsesIt()
+        Seed()
+        _Db.Execute("UPDATE SFSUsers SET us_Data = 'corrupted' WHERE us_Username = 'bob'")
+        Open(New SecurityDialog())
+        SelectNode(Text("SFSTText - Restriction Sets"), "Office hours")
+        Dim workstations As ComboBox = Find(Of ComboBox)("cboWorkstation")
+        Assert.Equal({"*", "PC1"}, workstations.Items.Cast(Of String)())
+        Assert.Equal("*", workstations.Text)
+        Dim picture As PictureBox = Find(Of PictureBox)("picContext")
+        Dim everywhere As System.Drawing.Image = picture.Image
+        workstations.SelectedIndex = 1
+        Assert.NotSame(everywhere, picture.Image)
+        Assert.Equal({"Managers [Role]", "  Reports [Permission Category]", "    Reports.Run [Blocked]"}, Nodes("tvRestrictionRoles"))
+        Assert.Equal("1", StatusText("ssRestrictionRoles", "ssRestrictionRoles_Count"))
+        Assert.Equal({"Tester, bob [User Bad]", "  Reports [Permission Category]", "    Reports.Run [Granted]"}, Nodes("tvRestrictionUsers"))
+        Assert.True(Find(Of TreeView)("tvRestrictionUsers").ImageList.Images.ContainsKey("User Bad"))
+    End Sub
+
+    ' Job 20 and 26: a user whose data does not decrypt shows as corrupted, with only Delete enabled; Delete is hidden
+    ' at run time, and a design-time editor deletes him with his roles.
+    <Fact>
+    Public Sub CorruptedUserIsRecognisedAndDeletedInDesignTime()
+        Seed()
+        _Db.Execute("UPDATE SFSUsers SET us_Data = 'corrupted' WHERE us_Username = 'bob'")
+        Open(New SecurityDialog())
+        SelectNode(Text("SFSTText - Users"), "Tester, bob")
+        Assert.True(Find(Of Panel)("pnlInvalidUser").Visible)
+        Assert.Equal(Text("SFSTText - InvalidUser"), Find(Of Label)("lblTitle").Text)
+        Assert.True(MenuItem("cmType_UserDelete").Enabled)
+        Assert.False(MenuItem("cmType_UserDelete").Available)
+        Assert.False(MenuItem("cmType_UserEdit").Enabled)
+        _Dialog.Close()
+
+        _Db.Execute("INSERT INTO SFSProjects (sproj_Name, sproj_SecurityKey) VALUES ('Shop', 'shop seed')")
+        _Db.Execute("UPDATE SFSUsers SET us_sproj_pk = 1 WHERE us_Username = 'bob'")
+        Open(New SecurityDialog(1, Nothing, Nothing))
+        SelectNode(Text("SFSTText - Users"), "Tester, bob")
+        MenuItem("cmType_UserDelete").PerformClick()
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSUsers WHERE us_Username = 'bob'"))
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSUsersXRoles WHERE ur_us_pk = 1"))
+        Assert.Empty(Find(Of TreeView)("tvType").Nodes(1).Nodes)
+    End Sub
+
+    ' Job 32 and 41: Delete on a selected role or restriction set removes it from the database and the tree.
+    <Fact>
+    Public Sub DeletingARoleOrARestrictionSetRemovesIt()
+        Seed()
+        Open(New SecurityDialog())
+        SelectNode(Text("SFSTText - Roles"), "Temps")
+        ToolItem("tsMain_RolesDelete").PerformClick()
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRoles WHERE rl_Role = 'Temps'"))
+        Assert.Equal({"Clerks [Role]", "Managers [Role]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(2)))
+        SelectNode(Text("SFSTText - Restriction Sets"), "Office hours")
+        MenuItem("cmType_RestrictionDelete").PerformClick()
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRestrictions"))
+        Assert.Empty(Find(Of TreeView)("tvType").Nodes(4).Nodes)
+    End Sub
+
+    ' Job 42: Edit, change, Save stores the preferences and publishes them (audited); Cancel after a change leaves the
+    ' stored ones.
+    <Fact>
+    Public Sub PreferencesAreEditedSavedAndCancelled()
+        Open(New SecurityDialog())
+        SelectNode(Text("SFSTText - Global Preferences"))
+        Dim attempts As NumericUpDown = Find(Of NumericUpDown)("NumericUpDown3")
+        Dim audits As New List(Of SecurityAuditAction)
+        Dim audit As EventHandler(Of SecurityAuditEventArgs) = Sub(sender, e) audits.Add(e.Action)
+        AddHandler SecurityBasics.SecurityAudit, audit
+        Try
+            DialogCloser.Click(_Dialog, "cmdPrefsEdit")
+            attempts.Value = 7
+            Find(Of NumericUpDown)("nudMinLength").Value = 9
+            DialogCloser.Click(_Dialog, "cmdPrefsSave")
+        Finally
+            RemoveHandler SecurityBasics.SecurityAudit, audit
+        End Try
+        Assert.Equal(SecurityAuditAction.SecurityConfigurationChange, Assert.Single(audits))
+        Assert.Equal(7L, Scalar("SELECT sp_MaxInvalidLoginAttempts FROM SFSPreferences"))
+        Assert.Equal(9L, Scalar("SELECT sp_PwMinLength FROM SFSPreferences"))
+        Assert.Equal(7, SecurityBasics.MaximumInvalidLoginAttempts)
+
+        DialogCloser.Click(_Dialog, "cmdPrefsEdit")
+        attempts.Value = 2
+        DialogCloser.Click(_Dialog, "cmdPrefsCancel")
+        Assert.Equal(7L, Scalar("SELECT sp_MaxInvalidLoginAttempts FROM SFSPreferences"))
+        Assert.True(Find(Of Button)("cmdPrefsEdit").Enabled)
+        SecurityBasics.MaximumInvalidLoginAttempts = 3
+    End Sub
+
+    ' Job 44 and 45: Exit asks first (No stays, Yes closes with OK); F1 asks the host for the overview help topic.
+    <Fact>
+    Public Sub ExitAsksFirstAndF1RequestsHelp()
+        Open(New SecurityDialog())
+        Dim topics As New List(Of SecurityHelpTopics)
+        Dim help As SecurityBasics.SecurityHelpRequestedEventHandler = Sub(owner, topic) topics.Add(topic)
+        AddHandler SecurityBasics.SecurityHelpRequested, help
+        Try
+            ' On Windows F1 reaches the form as WM_HELP; Mono's WinForms sends none, so the test calls its handler.
+            GetType(Form).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_Dialog, {New HelpEventArgs(System.Drawing.Point.Empty)})
+        Finally
+            RemoveHandler SecurityBasics.SecurityHelpRequested, help
+        End Try
+        Assert.Equal(SecurityHelpTopics.Overview, Assert.Single(topics))
+
+        Assert.Equal(Text("SFSM_ConfirmExit"), DialogCloser.AnswerMessage(Sub() ToolItem("tsMain_Exit").PerformClick(), "cmdNo"))
+        Assert.True(_Dialog.Visible)
+        DialogCloser.AnswerMessage(Sub() ToolItem("tsMain_Exit").PerformClick(), "cmdYes")
+        Assert.False(_Dialog.Visible)
+        Assert.Equal(DialogResult.OK, _Dialog.DialogResult)
+    End Sub
+
+    ''' <summary>A design-time editor of project 1 (made here) whose permission editor is the test's
+    ''' SecurityDialogPermissionEditor; each call to the editor delegate is noted ("project/item/category/copy") and
+    ''' makes the next change of Changes.</summary>
+    Private Sub OpenDesignTime(ByVal Calls As List(Of String), ByVal Changes As Queue(Of Action(Of BusinessObjects.SFSPermissionsBO)), Optional ByVal Properties As SecurityDialog.ShowProjectPropertiesDeleg = Nothing)
+        _Db.Execute("INSERT INTO SFSProjects (sproj_Name, sproj_SecurityKey) VALUES ('Shop', 'shop seed')")
+        _Db.Execute("INSERT INTO SFSPermissions (pm_sproj_pk, pm_Key, pm_Category) VALUES (1, 'Stock.View', 'Stock'), (1, 'Stock.Count', 'Stock'), (1, 'Till.Open', 'Till')")
+        _Db.Execute("INSERT INTO SFSRoles (rl_sproj_pk, rl_Role) VALUES (1, 'Staff')")
+        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 1, 2), (1, 2, 2)")
+        Open(New SecurityDialog(1, Properties, Function(project, item, category, copy)
+                                                   Calls.Add(project & "/" & item & "/" & category & "/" & copy)
+                                                   Return New SecurityDialogPermissionEditor(item, Changes.Dequeue())
+                                               End Function))
+    End Sub
+
+    ' Job 12 (design time), 34 and 43: the project's editor shows the permission commands; New, Edit and Copy open the
+    ' host's editor with the project, the permission (-1 for a new one), the category and the copy flag, and the saved
+    ' permission shows in the tree; Project Properties calls the host with the project.
+    <Fact>
+    Public Sub DesignTimeAddsEditsAndCopiesPermissionsThroughTheHostsEditor()
+        Dim calls As New List(Of String)
+        Dim changes As New Queue(Of Action(Of BusinessObjects.SFSPermissionsBO))
+        Dim shown As New List(Of Integer)
+        OpenDesignTime(calls, changes, Sub(project) shown.Add(project))
+        Assert.True(ToolItem("tsMain_PermissionAdd").Available)
+        ToolItem("tsMain_ProjectProperties").PerformClick()
+        Assert.Equal({1}, shown)
+
+        SelectNode(Text("SFSTText - Permissions"), "Till")
+        changes.Enqueue(Sub(p)
+                            p.pm_sproj_pk = 1
+                            p.pm_Key = "Till.Close"
+                            p.pm_Category = "Till"
+                        End Sub)
+        ToolItem("tsMain_PermissionAdd").PerformClick()
+        Assert.Equal("1/-1/Till/False", calls.Last())
+        Assert.Equal({"Stock [Permission Category]", "  Stock.Count [Permission]", "  Stock.View [Permission]", "Till [Permission Category]", "  Till.Close [Permission]", "  Till.Open [Permission]"},
+                     Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
+
+        SelectNode(Text("SFSTText - Permissions"), "Till", "Till.Close")
+        changes.Enqueue(Sub(p) p.pm_Description = "Close the till")
+        ToolItem("tsMain_PermissionEdit").PerformClick()
+        Assert.Equal("1/4//False", calls.Last())
+        Assert.Equal("Close the till", CStr(_Db.Execute("SELECT pm_Description FROM SFSPermissions WHERE pm_pk = 4")))
+
+        SelectNode(Text("SFSTText - Permissions"), "Till", "Till.Close")
+        changes.Enqueue(Sub(p)
+                            Dim description As String = p.pm_Description
+                            p.Add()
+                            p.pm_sproj_pk = 1
+                            p.pm_Key = "Till.Count"
+                            p.pm_Category = "Till"
+                            p.pm_Description = description
+                        End Sub)
+        MenuItem("cmType_PermissionCopy").PerformClick()
+        Assert.Equal("1/4/Till/True", calls.Last())
+        Assert.Equal("Close the till", CStr(_Db.Execute("SELECT pm_Description FROM SFSPermissions WHERE pm_Key = 'Till.Count'")))
+        Assert.Contains("  Till.Count [Permission]", Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
+    End Sub
+
+    ' Job 35 and 36: in design time a permission's key is copied to the clipboard, a permission is deleted with the
+    ' roles' links to it, and a whole category after its question is answered Yes.
+    <Fact>
+    Public Sub DesignTimeCopiesAKeyAndDeletesAPermissionAndACategory()
+        OpenDesignTime(New List(Of String), New Queue(Of Action(Of BusinessObjects.SFSPermissionsBO)))
+        SelectNode(Text("SFSTText - Permissions"), "Stock", "Stock.View")
+        MenuItem("cmType_PermissionCopyKey").PerformClick()
+        Assert.Equal("Stock.View", Clipboard.GetText())
+
+        ToolItem("tsMain_PermissionDelete").PerformClick()
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSPermissions WHERE pm_Key = 'Stock.View'"))
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRolesXPermissions WHERE rp_pm_pk = 1"))
+        Assert.Equal({"Stock [Permission Category]", "  Stock.Count [Permission]", "Till [Permission Category]", "  Till.Open [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
+
+        SelectNode(Text("SFSTText - Permissions"), "Stock")
+        Dim question As String = DialogCloser.AnswerMessage(Sub() MenuItem("cmType_PermissionDelete").PerformClick(), "cmdYes")
+        Assert.Equal(String.Format(Text("SFSM_PermissionCategoryDelete"), "Stock", 1), question)
+        Assert.Equal("Till.Open", CStr(_Db.Execute("SELECT group_concat(pm_Key) FROM SFSPermissions")))
+        Assert.Equal({"Till [Permission Category]", "  Till.Open [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
+    End Sub
+
 End Class
