@@ -22,9 +22,10 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
 
         ''' <summary>Fills a business object as the settings say (ListPopulationSettings.Fill, with these
         ''' arguments, which ListPopulating may set or change) and makes one item of each row: each column's
-        ''' text from FormatColumns (FormattedString and StandardProperty format the DisplayFieldNames values;
-        ''' PopulatedThroughEvent and NoPopulation leave it to RowPopulating), then the RowPopulating handlers'
-        ''' image and texts; the item's Tag is the row's ValueMember.</summary>
+        ''' text is its FormatColumns entry's FormatString over the DisplayFieldNames values, empty without one
+        ''' (whatever its population type: UserCopyDialog's NoPopulation columns carry "{0}" and "{1}" under the
+        ''' titles User Name and Full Name), then the RowPopulating handlers set the image and any texts; the
+        ''' item's Tag is the row's ValueMember.</summary>
         Public Sub Requery(ByVal ParamArray Args() As Object)
             Dim settings As UI.ListViewPopulationSettings = PopulationDataSourceSettings
             Dim businessObject As Business.BusinessLayer = settings.Fill(Sub(e) RaiseEvent ListPopulating(e), Args)
@@ -34,8 +35,7 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
                 Dim fields As Object() = settings.DisplayValues(row)
                 Dim values As New RowPopulatingValues()
                 For Each column As UI.ListViewPopulationColumn In settings.FormatColumns
-                    Dim formatted As Boolean = column.PopulationType = UI.ListViewColumnPopulationType.FormattedString OrElse column.PopulationType = UI.ListViewColumnPopulationType.StandardProperty
-                    values.Add(New RowPopulatingValue With {.DisplayValue = If(formatted AndAlso Not String.IsNullOrEmpty(column.FormatString), String.Format(column.FormatString, fields), String.Empty)})
+                    values.Add(New RowPopulatingValue With {.DisplayValue = If(String.IsNullOrEmpty(column.FormatString), String.Empty, String.Format(column.FormatString, fields))})
                 Next
                 Dim rowArgs As New RowPopulatingEventArgs(row, values)
                 RaiseEvent RowPopulating(rowArgs)
