@@ -9,6 +9,7 @@ Public Class SecurityDialogTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         _Dialog?.Dispose()
+        SecurityBasics.MaximumInvalidLoginAttempts = 3
         ' A design-time editor marks the whole process as design time (a Shared flag it only ever sets): clear it.
         GetType(SecurityDialog).GetField("_IsDesignTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
         _Db.Dispose()
@@ -96,20 +97,25 @@ Public Class SecurityDialogTests
         Return CLng(_Db.Execute(Sql))
     End Function
 
+    ''' <summary>The security audit events that Work raises.</summary>
+    Private Shared Function Audits(ByVal Work As Action) As List(Of SecurityAuditAction)
+        Dim raised As New List(Of SecurityAuditAction)
+        Dim audit As EventHandler(Of SecurityAuditEventArgs) = Sub(sender, e) raised.Add(e.Action)
+        AddHandler SecurityBasics.SecurityAudit, audit
+        Try
+            Work()
+        Finally
+            RemoveHandler SecurityBasics.SecurityAudit, audit
+        End Try
+        Return raised
+    End Function
+
     ' Job 12 and 17: the runtime editor opens (audited) on All Users; each base node and category shows its list with
     ' its count, a picked row becomes the current item, and the design-time commands are hidden.
     <Fact>
     Public Sub RuntimeEditorOpensOnAllUsersAndListsEachBranch()
         Seed()
-        Dim audits As New List(Of SecurityAuditAction)
-        Dim audit As EventHandler(Of SecurityAuditEventArgs) = Sub(sender, e) audits.Add(e.Action)
-        AddHandler SecurityBasics.SecurityAudit, audit
-        Try
-            Open(New SecurityDialog())
-        Finally
-            RemoveHandler SecurityBasics.SecurityAudit, audit
-        End Try
-        Assert.Equal(SecurityAuditAction.ApplicationOpened, Assert.Single(audits))
+        Assert.Equal(SecurityAuditAction.ApplicationOpened, Assert.Single(Audits(Sub() Open(New SecurityDialog()))))
         Assert.Equal({Text("SFSTText - Global Preferences"), Text("SFSTText - Users"), Text("SFSTText - Roles"), Text("SFSTText - Permissions"), Text("SFSTText - Restriction Sets")},
                      Find(Of TreeView)("tvType").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
         Assert.Equal(Text("SFSTText - All Users"), Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.GradientFormHeader)("gfhDetail").Title)
@@ -280,18 +286,13 @@ Public Class SecurityDialogTests
         Open(New SecurityDialog())
         SelectNode(Text("SFSTText - Global Preferences"))
         Dim attempts As NumericUpDown = Find(Of NumericUpDown)("NumericUpDown3")
-        Dim audits As New List(Of SecurityAuditAction)
-        Dim audit As EventHandler(Of SecurityAuditEventArgs) = Sub(sender, e) audits.Add(e.Action)
-        AddHandler SecurityBasics.SecurityAudit, audit
-        Try
-            DialogCloser.Click(_Dialog, "cmdPrefsEdit")
-            attempts.Value = 7
-            Find(Of NumericUpDown)("nudMinLength").Value = 9
-            DialogCloser.Click(_Dialog, "cmdPrefsSave")
-        Finally
-            RemoveHandler SecurityBasics.SecurityAudit, audit
-        End Try
-        Assert.Equal(SecurityAuditAction.SecurityConfigurationChange, Assert.Single(audits))
+        Dim saved As List(Of SecurityAuditAction) = Audits(Sub()
+                                                               DialogCloser.Click(_Dialog, "cmdPrefsEdit")
+                                                               attempts.Value = 7
+                                                               Find(Of NumericUpDown)("nudMinLength").Value = 9
+                                                               DialogCloser.Click(_Dialog, "cmdPrefsSave")
+                                                           End Sub)
+        Assert.Equal(SecurityAuditAction.SecurityConfigurationChange, Assert.Single(saved))
         Assert.Equal(7L, Scalar("SELECT sp_MaxInvalidLoginAttempts FROM SFSPreferences"))
         Assert.Equal(9L, Scalar("SELECT sp_PwMinLength FROM SFSPreferences"))
         Assert.Equal(7, SecurityBasics.MaximumInvalidLoginAttempts)
@@ -301,7 +302,6 @@ Public Class SecurityDialogTests
         DialogCloser.Click(_Dialog, "cmdPrefsCancel")
         Assert.Equal(7L, Scalar("SELECT sp_MaxInvalidLoginAttempts FROM SFSPreferences"))
         Assert.True(Find(Of Button)("cmdPrefsEdit").Enabled)
-        SecurityBasics.MaximumInvalidLoginAttempts = 3
     End Sub
 
     ' Job 44 and 45: Exit asks first (No stays, Yes closes with OK); F1 asks the host for the overview help topic.
