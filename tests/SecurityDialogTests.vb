@@ -342,7 +342,7 @@ Public Class SecurityDialogTests
 
     ' Job 12 (design time), 34 and 43: the project's editor shows the permission commands; New, Edit and Copy open the
     ' host's editor with the project, the permission (-1 for a new one), the category and the copy flag, and the saved
-    ' permission shows in the tree; Project Properties calls the host with the project.
+    ' permission shows in the tree, a new category with it; Project Properties calls the host with the project.
     <Fact>
     Public Sub DesignTimeAddsEditsAndCopiesPermissionsThroughTheHostsEditor()
         Dim calls As New List(Of String)
@@ -357,32 +357,32 @@ Public Class SecurityDialogTests
         changes.Enqueue(Sub(p)
                             p.pm_sproj_pk = 1
                             p.pm_Key = "Till.Close"
-                            p.pm_Category = "Till"
+                            p.pm_Category = "Cash"
                         End Sub)
         ToolItem("tsMain_PermissionAdd").PerformClick()
         Assert.Equal("1/-1/Till/False", calls.Last())
-        Assert.Equal({"Stock [Permission Category]", "  Stock.Count [Permission]", "  Stock.View [Permission]", "Till [Permission Category]", "  Till.Close [Permission]", "  Till.Open [Permission]"},
+        Assert.Equal({"Cash [Permission Category]", "  Till.Close [Permission]", "Stock [Permission Category]", "  Stock.Count [Permission]", "  Stock.View [Permission]", "Till [Permission Category]", "  Till.Open [Permission]"},
                      Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
 
-        SelectNode(Text("SFSTText - Permissions"), "Till", "Till.Close")
+        SelectNode(Text("SFSTText - Permissions"), "Cash", "Till.Close")
         changes.Enqueue(Sub(p) p.pm_Description = "Close the till")
         ToolItem("tsMain_PermissionEdit").PerformClick()
         Assert.Equal("1/4//False", calls.Last())
         Assert.Equal("Close the till", CStr(_Db.Execute("SELECT pm_Description FROM SFSPermissions WHERE pm_pk = 4")))
 
-        SelectNode(Text("SFSTText - Permissions"), "Till", "Till.Close")
+        SelectNode(Text("SFSTText - Permissions"), "Cash", "Till.Close")
         changes.Enqueue(Sub(p)
                             Dim description As String = p.pm_Description
                             p.Add()
                             p.pm_sproj_pk = 1
                             p.pm_Key = "Till.Count"
-                            p.pm_Category = "Till"
+                            p.pm_Category = "Cash"
                             p.pm_Description = description
                         End Sub)
         MenuItem("cmType_PermissionCopy").PerformClick()
-        Assert.Equal("1/4/Till/True", calls.Last())
+        Assert.Equal("1/4/Cash/True", calls.Last())
         Assert.Equal("Close the till", CStr(_Db.Execute("SELECT pm_Description FROM SFSPermissions WHERE pm_Key = 'Till.Count'")))
-        Assert.Contains("  Till.Count [Permission]", Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
+        Assert.Equal({"Cash [Permission Category]", "  Till.Close [Permission]", "  Till.Count [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)).Take(3))
     End Sub
 
     ' Job 35 and 36: in design time a permission's key is copied to the clipboard, a permission is deleted with the
