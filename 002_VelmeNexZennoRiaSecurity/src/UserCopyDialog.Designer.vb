@@ -119,9 +119,9 @@ Partial Class UserCopyDialog
         ListViewPopulationColumn8.FormatString = ""
         ListViewPopulationColumn8.PopulationType = VelmeNex.ZennoRia.UI.ListViewColumnPopulationType.NoPopulation
         ListViewPopulationColumn9.FormatString = "{0}"
-        ListViewPopulationColumn9.PopulationType = VelmeNex.ZennoRia.UI.ListViewColumnPopulationType.FormattedString
+        ListViewPopulationColumn9.PopulationType = VelmeNex.ZennoRia.UI.ListViewColumnPopulationType.NoPopulation
         ListViewPopulationColumn7.FormatString = "{1}"
-        ListViewPopulationColumn7.PopulationType = VelmeNex.ZennoRia.UI.ListViewColumnPopulationType.FormattedString
+        ListViewPopulationColumn7.PopulationType = VelmeNex.ZennoRia.UI.ListViewColumnPopulationType.NoPopulation
         ListViewPopulationSettings6.FormatColumns.AddRange(New VelmeNex.ZennoRia.UI.ListViewPopulationColumn() {ListViewPopulationColumn8, ListViewPopulationColumn9, ListViewPopulationColumn7})
         ListViewPopulationSettings6.FormatString = "{0}"
         ListViewPopulationSettings6.MethodToExecute = "FillAll;System.Int32"
