@@ -113,7 +113,7 @@ Public Class RoleEditor
 		' Removing a row changes the collection being enumerated, so the loop must stop right
 		' after the single ReadOnly row is removed.
 		For Each row As DataRow In _ActionSourceNoReadOnly.Rows
-			If row("Value").Equals(PermissionAction.ReadOnly) Then
+			If CInt(row("Value")) = PermissionAction.ReadOnly Then
 				_ActionSourceNoReadOnly.Rows.Remove(row)
 				Exit For
 			End If
@@ -657,8 +657,8 @@ Public Class RoleEditor
 
 	Private Sub PermissionsBO_ParentFormLoading() Handles PermissionsBO.ParentFormLoading
 
-		' In copy mode the rows built in the constructor must survive, so the fill is skipped.
-		If Not _IsCopy Then
+		' The permission list is read in every mode: the rows a copy builds are in RolesXPermissionsBO.
+		If PermissionsBO.IsEmpty Then
 			PermissionsBO.FillAll(_ProjectPK)
 		End If
 
