@@ -31,6 +31,12 @@ Module Program
 
         If Not Login.ShowLoginAndAuthUser(True) Then Return 1
         Console.WriteLine("Signed in: " & BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.CurrentUser.UserPK))
+        ' The session locks when the user has been idle for his timeout, or at once when F12 is let go (the lock key
+        ' is a bare key code: one with Ctrl or Shift never matches); signing in again may be as another user.
+        AddHandler SessionLock.SessionTimeout, Sub(sender, e) Console.WriteLine("Session timed out")
+        AddHandler SessionLock.AfterSessionLock, Sub(sender, e) Console.WriteLine("Signed in again: " & BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.CurrentUser.UserPK))
+        SessionLock.SessionLockKey = System.Windows.Forms.Keys.F12
+        SessionLock.StartSessionMonitoring()
         System.Windows.Forms.Application.Run(New SecurityDialog())
         Return 0
     End Function
