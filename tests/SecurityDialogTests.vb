@@ -279,8 +279,8 @@ Public Class SecurityDialogTests
         Assert.Empty(Find(Of TreeView)("tvType").Nodes(4).Nodes)
     End Sub
 
-    ' Job 42: Edit, change, Save stores the preferences and publishes them (audited); Cancel after a change leaves the
-    ' stored ones.
+    ' Job 42: Edit, change, Save stores the preferences and publishes them (audited); Cancel after a change shows and
+    ' leaves the stored ones.
     <Fact>
     Public Sub PreferencesAreEditedSavedAndCancelled()
         Open(New SecurityDialog())
@@ -300,6 +300,7 @@ Public Class SecurityDialogTests
         DialogCloser.Click(_Dialog, "cmdPrefsEdit")
         attempts.Value = 2
         DialogCloser.Click(_Dialog, "cmdPrefsCancel")
+        Assert.Equal(7D, attempts.Value)
         Assert.Equal(7L, Scalar("SELECT sp_MaxInvalidLoginAttempts FROM SFSPreferences"))
         Assert.True(Find(Of Button)("cmdPrefsEdit").Enabled)
     End Sub

@@ -501,6 +501,7 @@ Namespace VelmeNex.ZennoRia.Business
             End If
             EditingState = BusinessEditingState.Browsing
             OnCurrentDataTableRefilled()
+            Refresh()
             Return Data.SaveUndoResult.Success
         End Function
 

@@ -47,6 +47,12 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         Private Sub OnParentFormLoading() Implements IParentFormLoading.OnParentFormLoading
             Text = UI.Localization.Localize(LocalizationKey, Text)
         End Sub
+
+        ' Mono draws no text in a label that is not higher than its font's line (13 pixels, the height the designer
+        ' files give most labels): a label is made at least one pixel higher than that.
+        Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
+            MyBase.SetBoundsCore(x, y, width, Math.Max(height, FontHeight + 1), specified)
+        End Sub
     End Class
 
     Public Class LinkLabel
