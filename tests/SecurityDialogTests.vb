@@ -258,23 +258,26 @@ Public Class SecurityDialogTests
         _Db.Execute("UPDATE SFSUsers SET us_sproj_pk = 1 WHERE us_Username = 'bob'")
         Open(New SecurityDialog(1, Nothing, Nothing))
         SelectNode(Text("SFSTText - Users"), "Tester, bob")
-        MenuItem("cmType_UserDelete").PerformClick()
+        DialogCloser.AnswerMessage(Sub() MenuItem("cmType_UserDelete").PerformClick(), "cmdYes")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSUsers WHERE us_Username = 'bob'"))
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSUsersXRoles WHERE ur_us_pk = 1"))
         Assert.Empty(Find(Of TreeView)("tvType").Nodes(1).Nodes)
     End Sub
 
-    ' Job 32 and 41: Delete on a selected role or restriction set removes it from the database and the tree.
+    ' Job 32 and 41: Delete on a selected role or restriction set asks first; No keeps it, Yes removes it from the
+    ' database and the tree.
     <Fact>
     Public Sub DeletingARoleOrARestrictionSetRemovesIt()
         Seed()
         Open(New SecurityDialog())
         SelectNode(Text("SFSTText - Roles"), "Temps")
-        ToolItem("tsMain_RolesDelete").PerformClick()
+        Assert.Equal(Text("SFSTText - AutoDeleteMessageKey"), DialogCloser.AnswerMessage(Sub() ToolItem("tsMain_RolesDelete").PerformClick(), "cmdNo"))
+        Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM SFSRoles WHERE rl_Role = 'Temps'"))
+        DialogCloser.AnswerMessage(Sub() ToolItem("tsMain_RolesDelete").PerformClick(), "cmdYes")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRoles WHERE rl_Role = 'Temps'"))
         Assert.Equal({"Clerks [Role]", "Managers [Role]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(2)))
         SelectNode(Text("SFSTText - Restriction Sets"), "Office hours")
-        MenuItem("cmType_RestrictionDelete").PerformClick()
+        DialogCloser.AnswerMessage(Sub() MenuItem("cmType_RestrictionDelete").PerformClick(), "cmdYes")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRestrictions"))
         Assert.Empty(Find(Of TreeView)("tvType").Nodes(4).Nodes)
     End Sub
@@ -395,7 +398,7 @@ Public Class SecurityDialogTests
         MenuItem("cmType_PermissionCopyKey").PerformClick()
         Assert.Equal("Stock.View", Clipboard.GetText())
 
-        ToolItem("tsMain_PermissionDelete").PerformClick()
+        DialogCloser.AnswerMessage(Sub() ToolItem("tsMain_PermissionDelete").PerformClick(), "cmdYes")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSPermissions WHERE pm_Key = 'Stock.View'"))
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRolesXPermissions WHERE rp_pm_pk = 1"))
         Assert.Equal({"Stock [Permission Category]", "  Stock.Count [Permission]", "Till [Permission Category]", "  Till.Open [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))

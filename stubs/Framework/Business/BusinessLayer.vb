@@ -379,10 +379,18 @@ Namespace VelmeNex.ZennoRia.Business
         ''' written (OnBeforeDelete may cancel it); the callers that pass True, or nothing, save later.</summary>
         Public Function DeleteCurrentRow(Optional ByVal DeferSave As Boolean = True) As Integer
             Dim row As DataRow = CurrentRow
-            If row Is Nothing Then Return 0
+            If row Is Nothing OrElse Not ConfirmDelete() Then Return 0
             row.Delete()
             If Not DeferSave Then Save()
             Return If(DeferSave OrElse row.RowState = DataRowState.Detached, 1, 0)
+        End Function
+
+        ''' <summary>Asks the user first when the business object's form shows delete confirmations
+        ''' (AutoShowDeleteConfirmation, with its title and message keys); True to go on.</summary>
+        Private Function ConfirmDelete() As Boolean
+            Dim form As UI.Windows.Forms.StandardForm = TryCast(ParentContainer, UI.Windows.Forms.StandardForm)
+            If form Is Nothing OrElse Not form.AutoShowDeleteConfirmation Then Return True
+            Return Messaging.MessageForm.ShowMessage(UI.Localization.RetrieveTextValue(form.AutoDeleteTitleKey), UI.Localization.RetrieveTextValue(form.AutoDeleteMessageKey), MessageBoxButtons.YesNo) = Messaging.MessageFunctionType.Yes
         End Function
 
         ''' <summary>Checks the rules of every added or changed row and calls OnBeforeSave for each; a broken
