@@ -72,4 +72,11 @@ Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f
         End If
     End Sub
 
+    ''' <summary>Puts an input message for the window into this thread's queue as the window system does, for the
+    ''' message loop to take (WinForms has no public call for it; Mono's is XplatUI.PostMessage).</summary>
+    Public Shared Sub Post(ByVal Window As Form, ByVal Message As Integer, ByVal Key As Keys)
+        Dim postMessage As Reflection.MethodInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethods(Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Single(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters().Length = 4)
+        postMessage.Invoke(Nothing, {Window.Handle, [Enum].ToObject(postMessage.GetParameters()(1).ParameterType, Message), New IntPtr(Key), IntPtr.Zero})
+    End Sub
+
 End Class

@@ -316,7 +316,8 @@ Public Class SecurityDialogTests
         Dim help As SecurityBasics.SecurityHelpRequestedEventHandler = Sub(owner, topic) topics.Add(topic)
         AddHandler SecurityBasics.SecurityHelpRequested, help
         Try
-            ' On Windows F1 reaches the form as WM_HELP; Mono's WinForms sends none, so the test calls its handler.
+            ' F1 reaches the form as HelpRequested through the message loop's key handling (WM_HELP on Windows, the form
+            ' stand-in's command key under Mono), which the test's DoEvents pumping does not run: the test calls the handler.
             GetType(Form).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_Dialog, {New HelpEventArgs(System.Drawing.Point.Empty)})
         Finally
             RemoveHandler SecurityBasics.SecurityHelpRequested, help

@@ -59,13 +59,6 @@ Public Class SessionLockTests
                                                 End Sub)
     End Sub
 
-    ''' <summary>Puts an input message for the window into this thread's queue as the window system does, for the
-    ''' message loop to take (WinForms has no public call for it; Mono's is XplatUI.PostMessage).</summary>
-    Private Shared Sub Post(ByVal Window As Form, ByVal Message As Integer, ByVal Key As Keys)
-        Dim postMessage As Reflection.MethodInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethods(Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Single(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters().Length = 4)
-        postMessage.Invoke(Nothing, {Window.Handle, [Enum].ToObject(postMessage.GetParameters()(1).ParameterType, Message), New IntPtr(Key), IntPtr.Zero})
-    End Sub
-
     ''' <summary>Lets the messages run for the given time.</summary>
     Private Shared Sub Pump(ByVal Milliseconds As Integer)
         Dim until As Date = Now.AddMilliseconds(Milliseconds)
@@ -84,7 +77,7 @@ Public Class SessionLockTests
         Dim typingEnds As Date = Now.AddSeconds(5)
         SignInAgain(Sub()
                         Do While Now < typingEnds AndAlso _Told.Count = 0
-                            Post(window, VelmeNex.ZennoRia.Win32.User32.WM_KEYDOWN, Keys.A)
+                            DialogCloser.Post(window, VelmeNex.ZennoRia.Win32.User32.WM_KEYDOWN, Keys.A)
                             Pump(250)
                         Loop
                     End Sub, "lena")
@@ -118,7 +111,7 @@ Public Class SessionLockTests
         Assert.Empty(_Told)
         Dim hidden As Boolean
         SignInAgain(Sub()
-                        Post(window, VelmeNex.ZennoRia.Win32.User32.WM_KEYUP, Keys.F12)
+                        DialogCloser.Post(window, VelmeNex.ZennoRia.Win32.User32.WM_KEYUP, Keys.F12)
                         DialogCloser.WaitFor(Function() _Told.Count = 3)
                     End Sub, "lena", Sub(form) hidden = Not window.Visible)
         Assert.Equal({"before " & lena.us_pk, "attempt OK", "after " & lena.us_pk}, _Told)
@@ -127,7 +120,7 @@ Public Class SessionLockTests
         SessionLock.StopSessionMonitoring()
         Dim loginShown As Boolean
         SignInAgain(Sub()
-                        Post(window, VelmeNex.ZennoRia.Win32.User32.WM_KEYUP, Keys.F12)
+                        DialogCloser.Post(window, VelmeNex.ZennoRia.Win32.User32.WM_KEYUP, Keys.F12)
                         Pump(500)
                     End Sub, "lena", Sub(form) loginShown = True)
         Assert.False(loginShown)

@@ -9,6 +9,13 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
         ''' <summary>The permission key a user needs to see this form.</summary>
         Public Property ViewSecurityKey As String
 
+        ' Windows turns F1 into the form's HelpRequested (WM_HELP); Mono's WinForms does not, so the form does.
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If keyData <> Keys.F1 Then Return MyBase.ProcessCmdKey(msg, keyData)
+            OnHelpRequested(New HelpEventArgs(MousePosition))
+            Return True
+        End Function
+
         ''' <summary>Refreshes each of the form's business objects (the BusinessLayer components in the designer
         ''' containers of the form's classes): its bound controls show its values again (after another user signed in).</summary>
         Public Sub RefreshBusinessObjects()
