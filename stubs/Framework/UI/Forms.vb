@@ -16,18 +16,25 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
             Return True
         End Function
 
-        ''' <summary>Refreshes each of the form's business objects (the BusinessLayer components in the designer
-        ''' containers of the form's classes): its bound controls show its values again (after another user signed in).</summary>
+        ''' <summary>Refreshes each of the form's business objects: its bound controls show its values again
+        ''' (after another user signed in).</summary>
         Public Sub RefreshBusinessObjects()
+            FormBusinessObjects().ForEach(Sub(b) b.Refresh())
+        End Sub
+
+        ''' <summary>The BusinessLayer components in the designer containers of the form's classes, in their
+        ''' initialization order.</summary>
+        Protected Function FormBusinessObjects() As List(Of Business.BusinessLayer)
+            Dim found As New List(Of Business.BusinessLayer)
             Dim formType As Type = Me.GetType()
             Do Until formType Is GetType(BaseForm)
-                Dim container As IContainer = TryCast(formType.GetField("components", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)?.GetValue(Me), IContainer)
-                For Each businessObject As Business.BusinessLayer In If(container?.Components.OfType(Of Business.BusinessLayer)(), Enumerable.Empty(Of Business.BusinessLayer)())
-                    businessObject.Refresh()
-                Next
+                Dim components As FieldInfo = formType.GetField("components", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                Dim container As IContainer = If(components Is Nothing, Nothing, TryCast(components.GetValue(Me), IContainer))
+                If container IsNot Nothing Then found.AddRange(container.Components.OfType(Of Business.BusinessLayer)())
                 formType = formType.BaseType
             Loop
-        End Sub
+            Return found.OrderBy(Function(b) b.InitializationPriority).ToList()
+        End Function
 
     End Class
 
@@ -141,18 +148,6 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
             If rules.Count > AlertRows Then message &= ControlChars.NewLine & String.Format(Localization.RetrieveTextValue(BrokenRulesAlertTextAdditionalRowsKey), rules.Count - AlertRows)
             Messaging.MessageForm.ShowMessage(Localization.RetrieveTextValue(BrokenRulesAlertTitleKey), message, MessageBoxButtons.OK)
         End Sub
-
-        Private Function FormBusinessObjects() As List(Of Business.BusinessLayer)
-            Dim found As New List(Of Business.BusinessLayer)
-            Dim formType As Type = Me.GetType()
-            Do Until formType Is GetType(StandardForm)
-                Dim components As FieldInfo = formType.GetField("components", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
-                Dim container As IContainer = If(components Is Nothing, Nothing, TryCast(components.GetValue(Me), IContainer))
-                If container IsNot Nothing Then found.AddRange(container.Components.OfType(Of Business.BusinessLayer)())
-                formType = formType.BaseType
-            Loop
-            Return found.OrderBy(Function(b) b.InitializationPriority).ToList()
-        End Function
 
         Private Function PrimaryAndChildren() As IEnumerable(Of Business.BusinessLayer)
             Return {PrimaryBusinessObject}.Concat(FormBusinessObjects().Where(Function(b) b.ParentBusinessObject Is PrimaryBusinessObject))
