@@ -9,7 +9,8 @@ run() { if [ -n "${DISPLAY:-}" ]; then mono "$@"; else xvfb-run -a -s "-screen 0
 case "${1:-test}" in
   test)
     packages=$(dotnet msbuild tests/Tests.vbproj -getProperty:NuGetPackageRoot)
-    run "${packages%/}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Release/VelmeNex.Tests.dll ;;
+    # -noappdomain: Mono now and then hangs unloading a test domain that has run WinForms.
+    run "${packages%/}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" tests/bin/Release/VelmeNex.Tests.dll -noappdomain ;;
   example)
     shift; run example/bin/Release/Example.exe "$@" ;;
   *) echo "usage: bash build.sh [test | example [arguments]]" >&2; exit 2 ;;

@@ -2,6 +2,10 @@
 ' own dialog (seen with two dialog tests at once): the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+' libgdiplus is not safe against the finalizer thread freeing fonts and images while a form paints (seen as heap
+' corruption and aborts in GdipDeleteFont): the garbage of each closed dialog and finished test is finalized while
+' the test's thread waits.
+
 ''' <summary>
 ''' Answers a modal dialog in a test as its user would. A WinForms timer starts on the test's thread before the
 ''' dialog is shown; the dialog's message loop makes it tick, and the first tick that finds a visible form of
@@ -12,7 +16,7 @@ Public NotInheritable Class DialogCloser
     Public Shared Sub Answer(Of T As Form)(ByVal Show As Action, ByVal Reply As Action(Of T))
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
-Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
+                                       Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Not f.InvokeRequired)
                                        If dialog Is Nothing Then Return
                                        timer.Stop()
                                        Reply(dialog)
@@ -20,6 +24,12 @@ Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f
             timer.Start()
             Show()
         End Using
+        FinalizeGarbage()
+    End Sub
+
+    Public Shared Sub FinalizeGarbage()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     ''' <summary>Answers the message box that Show brings up with the named button (cmdOK, cmdCancel, cmdYes, cmdNo)

@@ -32,6 +32,7 @@ Public NotInheritable Class TestDatabase
         SecurityBasics.CurrentUser = Nothing
         Source.Dispose()
         IO.File.Delete(_FileName)
+        DialogCloser.FinalizeGarbage()
     End Sub
 
 End Class
