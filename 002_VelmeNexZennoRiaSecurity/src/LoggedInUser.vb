@@ -6,7 +6,7 @@ Public Class LoggedInUser
     Inherits SecurityUser
 
     Private ReadOnly _UserPK As Integer
-    Private ReadOnly _LockoutTime As TimeSpan
+    Private ReadOnly _OwnLockoutTime As TimeSpan?
     Private ReadOnly _IsAdministrator As Boolean
     ' Permission keys compare as the database compares them, without regard to case.
     Private ReadOnly _UserPermissions As New Dictionary(Of String, Permission)(StringComparer.OrdinalIgnoreCase)
@@ -15,7 +15,7 @@ Public Class LoggedInUser
     Private Sub New(ByVal User As BusinessObjects.SFSUsersBO)
         MyBase.New(DateTime.Now)
         _UserPK = User.us_pk
-        _LockoutTime = If(User.us_IsSessionTimeoutSet, New TimeSpan(User.us_SessionTimeoutInterval), SecurityBasics.SessionTimeout)
+        If User.us_IsSessionTimeoutSet Then _OwnLockoutTime = New TimeSpan(User.us_SessionTimeoutInterval)
         _IsAdministrator = User.us_IsAdministrator
 
         Using own As New BusinessObjects.SFSUserPermissionInfoBO
@@ -41,23 +41,21 @@ Public Class LoggedInUser
     ''' its start and end minute and its workstation pattern.
     ''' </summary>
     Private Shared Function ReadPermissions(ByVal Rows As Business.BusinessLayer, ByVal ActionField As String, ByVal KeyOf As Func(Of String)) As Dictionary(Of String, Permission)
-        Dim defaults As New Dictionary(Of String, PermissionInfo)
-        Dim contexts As New Dictionary(Of String, List(Of PermissionContext))
+        Dim permissions As New Dictionary(Of String, Permission)(StringComparer.OrdinalIgnoreCase)
         If Rows.MoveFirst() Then
             Do
                 Dim key As String = KeyOf()
                 Dim denied As DeniedActions = CType(Rows("pm_BlockedAction"), DeniedActions)
                 Dim msgOrKey As String = CStr(Rows("pm_BlockedMsgOrKey"))
-                If Not defaults.ContainsKey(key) Then
-                    defaults.Add(key, New PermissionInfo(CType(Rows(ActionField), PermissionAction), denied, msgOrKey))
-                    contexts.Add(key, New List(Of PermissionContext))
+                If Not permissions.ContainsKey(key) Then
+                    permissions.Add(key, New Permission(New PermissionInfo(CType(Rows(ActionField), PermissionAction), denied, msgOrKey), {}))
                 End If
                 If Not IsDBNull(Rows("ri_Action")) Then
-                    contexts(key).Add(New PermissionContext(New PermissionInfo(CType(Rows("ri_Action"), PermissionAction), denied, msgOrKey), CType(Rows("ri_DaysOfWeek"), DaysOfWeek), TimeSpan.FromMinutes(CInt(Rows("ri_StartTime"))), TimeSpan.FromMinutes(CInt(Rows("ri_EndTime"))), CStr(Rows("ri_Workstation"))))
+                    permissions(key).Contexts.Add(New PermissionContext(New PermissionInfo(CType(Rows("ri_Action"), PermissionAction), denied, msgOrKey), CType(Rows("ri_DaysOfWeek"), DaysOfWeek), TimeSpan.FromMinutes(CInt(Rows("ri_StartTime"))), TimeSpan.FromMinutes(CInt(Rows("ri_EndTime"))), CStr(Rows("ri_Workstation"))))
                 End If
             Loop While Rows.MoveNext()
         End If
-        Return defaults.ToDictionary(Function(d) d.Key, Function(d) New Permission(d.Value, contexts(d.Key).ToArray()))
+        Return permissions
     End Function
 
     ''' <summary>Makes the user in the BO's current row the current user.</summary>
@@ -91,7 +89,7 @@ Public Class LoggedInUser
 
     ''' <summary>The user's own session timeout where one is set, else SecurityBasics.SessionTimeout.</summary>
     Public Overrides Function GetUserLockoutTime() As TimeSpan
-        Return _LockoutTime
+        Return If(_OwnLockoutTime, MyBase.GetUserLockoutTime())
     End Function
 
 End Class

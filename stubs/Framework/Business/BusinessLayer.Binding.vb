@@ -83,7 +83,7 @@ Namespace VelmeNex.ZennoRia.Business
             Return TypeDescriptor.GetProperties(Me.GetType()).Find(Field, True)
         End Function
 
-        Private Function FieldValue(ByVal Field As String) As Object
+        Friend Function FieldValue(ByVal Field As String) As Object
             Dim fieldProp As PropertyDescriptor = FieldProperty(Field)
             Return If(fieldProp Is Nothing, Item(Field), fieldProp.GetValue(Me))
         End Function

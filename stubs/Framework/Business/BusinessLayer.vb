@@ -187,7 +187,8 @@ Namespace VelmeNex.ZennoRia.Business
             Next
         End Function
 
-        ''' <summary>Copies the rows of another business object into this one.</summary>
+        ''' <summary>Copies the rows of another business object into this one: appended rows keep their state,
+        ''' rows filled from the view come in unchanged, as from a fill.</summary>
         Public Sub CopyDataFrom(ByVal Source As BusinessLayerBase, ByVal CloneType As BusinessCloneDataType)
             Dim rows As IEnumerable(Of DataRow)
             If CloneType = BusinessCloneDataType.ClearAndFillFromDefaultView Then
@@ -199,10 +200,11 @@ Namespace VelmeNex.ZennoRia.Business
             For Each row As DataRow In rows
                 CurrentDataTable.ImportRow(row)
             Next
+            If CloneType = BusinessCloneDataType.ClearAndFillFromDefaultView Then CurrentDataTable.AcceptChanges()
             _Position = 0
         End Sub
 
-        ''' <summary>The controls bound to this business object (kept for the binding of issue 7).</summary>
+        ''' <summary>The controls bound to this business object.</summary>
         Protected Friend ReadOnly Property BoundControls As New List(Of System.Windows.Forms.Control)
 
         Public Sub AddToListOfBoundControls(ByVal BoundControl As System.Windows.Forms.Control)

@@ -37,9 +37,6 @@ Namespace VelmeNex.ZennoRia.Business
     Public Class BusinessLayerFieldEnumDictionary
         Inherits Dictionary(Of String, [Enum])
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal Capacity As Integer)
             MyBase.New(Capacity)
         End Sub
@@ -141,21 +138,12 @@ Namespace VelmeNex.ZennoRia.Business
         Inherits EventArgs
     End Class
 
-    ''' <summary>Asks the handlers of a business object what the user may do with one field.</summary>
+    ''' <summary>The arguments of a field's security check, which the business objects create; nothing here reads them.</summary>
     Public Class CheckFieldSecurityEventArgsBase
         Inherits EventArgs
 
         Public Sub New(ByVal Field As [Enum], ByVal CustomField As String, ByVal PermissionKey As String, ByVal Perm As Security.PermissionInfo)
-            Me.FieldEnum = Field
-            Me.CustomField = CustomField
-            Me.PermissionKey = PermissionKey
-            Me.Perm = Perm
         End Sub
-
-        Public ReadOnly Property FieldEnum As [Enum]
-        Public ReadOnly Property CustomField As String
-        Public ReadOnly Property PermissionKey As String
-        Public ReadOnly Property Perm As Security.PermissionInfo
     End Class
 
     Public Class CheckFieldSecurityEventArgs(Of TField)
@@ -164,12 +152,6 @@ Namespace VelmeNex.ZennoRia.Business
         Public Sub New(ByVal Field As [Enum], ByVal CustomField As String, ByVal PermissionKey As String, ByVal Perm As Security.PermissionInfo)
             MyBase.New(Field, CustomField, PermissionKey, Perm)
         End Sub
-
-        Public ReadOnly Property Field As TField
-            Get
-                Return CType(CObj(FieldEnum), TField)
-            End Get
-        End Property
     End Class
 
     Public Class BeforeDeleteEventArgs
@@ -215,10 +197,7 @@ Namespace VelmeNex.ZennoRia.Business
         Inherits Attribute
 
         Public Sub New(ByVal Suppress As Boolean)
-            Me.Suppress = Suppress
         End Sub
-
-        Public ReadOnly Property Suppress As Boolean
     End Class
 
     ''' <summary>Which business objects of a form its add-new and undo cover.</summary>

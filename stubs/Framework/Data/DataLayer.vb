@@ -47,7 +47,7 @@ Namespace VelmeNex.ZennoRia.Data
         End Function
 
         ''' <summary>Runs the statements (one or more) and returns the number of rows they changed.</summary>
-        Public Function ExecuteNonQuery(ByVal Command As SqlCommand) As Integer
+        Friend Function ExecuteNonQuery(ByVal Command As SqlCommand) As Integer
             Using sqlite As SqliteCommand = ToSqlite(Command)
                 Return sqlite.ExecuteNonQuery()
             End Using

@@ -27,7 +27,7 @@ Namespace VelmeNex.ZennoRia.Messaging
             ShowInTaskbar = False
             StartPosition = FormStartPosition.CenterScreen
             Dim textSize As Size = TextRenderer.MeasureText(Message, Font, New Size(400, 0), TextFormatFlags.WordBreak)
-            Controls.Add(New System.Windows.Forms.Label With {.Name = "lblMessage", .Text = Message, .Bounds = New Rectangle(12, 12, textSize.Width, textSize.Height)})
+            Controls.Add(New UI.Windows.Forms.Label With {.Name = "lblMessage", .Text = Message, .Bounds = New Rectangle(12, 12, textSize.Width, textSize.Height)})
             Dim results As DialogResult() = ButtonResults(Buttons)
             Dim width As Integer = Math.Max(textSize.Width, results.Length * (ButtonWidth + 6)) + 24
             Dim top As Integer = textSize.Height + 28

@@ -53,7 +53,7 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
             Dim valueColumn As DataColumn = businessObject.CurrentDataTable.Columns(settings.ValueMember)
             Dim table As DataTable = NewTable(If(valueColumn Is Nothing, GetType(Object), valueColumn.DataType))
             For Each row As Business.BusinessLayer In businessObject.GetEnumerable()
-                table.Rows.Add(UI.ListPopulationSettings.FieldValue(row, settings.ValueMember), String.Format(settings.FormatString, settings.DisplayValues(row)))
+                table.Rows.Add(row.FieldValue(settings.ValueMember), String.Format(settings.FormatString, settings.DisplayValues(row)))
             Next
             ShowList(table)
         End Sub

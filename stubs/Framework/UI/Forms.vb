@@ -126,7 +126,6 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
             Dim result As Data.SaveUndoResult = Data.SaveUndoResult.Success
             For Each businessObject As Business.BusinessLayer In If(IncludeInFormUndoType = Business.IncludeInFormTypeOptions.All, FormBusinessObjects(), PrimaryAndChildren())
                 If businessObject.Undo(Business.BusinessUndoType.AllRows) <> Data.SaveUndoResult.Success Then result = Data.SaveUndoResult.Failed
-                businessObject.Refresh()
             Next
             Return result
         End Function

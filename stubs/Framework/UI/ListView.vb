@@ -39,7 +39,7 @@ Namespace VelmeNex.ZennoRia.UI.Windows.Forms
                 Next
                 Dim rowArgs As New RowPopulatingEventArgs(row, values)
                 RaiseEvent RowPopulating(rowArgs)
-                Items.Add(New ListViewItem(values.Select(Function(v) v.DisplayValue).ToArray()) With {.ImageKey = rowArgs.ImageKey, .Tag = UI.ListPopulationSettings.FieldValue(row, settings.ValueMember)})
+                Items.Add(New ListViewItem(values.Select(Function(v) v.DisplayValue).ToArray()) With {.ImageKey = rowArgs.ImageKey, .Tag = row.FieldValue(settings.ValueMember)})
             Next
             EndUpdate()
         End Sub

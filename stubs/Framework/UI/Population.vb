@@ -63,13 +63,7 @@ Namespace VelmeNex.ZennoRia.UI
 
         ''' <summary>The DisplayFieldNames' values of the current row, for FormatString's placeholders.</summary>
         Friend Function DisplayValues(ByVal Row As Business.BusinessLayer) As Object()
-            Return DisplayFieldNames.Select(Function(f) FieldValue(Row, f)).ToArray()
-        End Function
-
-        ''' <summary>A field of the current row: the business object's property of that name (in any case), else its column.</summary>
-        Friend Shared Function FieldValue(ByVal Row As Business.BusinessLayer, ByVal Field As String) As Object
-            Dim found As PropertyInfo = Row.GetType().GetProperty(Field, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
-            Return If(found Is Nothing, Row(Field), found.GetValue(Row))
+            Return DisplayFieldNames.Select(Function(f) Row.FieldValue(f)).ToArray()
         End Function
 
         ''' <summary>A type by its full name, in any loaded assembly.</summary>
