@@ -27,6 +27,10 @@ Public NotInheritable Class DialogCloser
         FinalizeGarbage()
     End Sub
 
+    Public Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+        Return DirectCast(Form.Controls.Find(Name, True).Single(), T)
+    End Function
+
     Public Shared Sub FinalizeGarbage()
         GC.Collect()
         GC.WaitForPendingFinalizers()
@@ -45,7 +49,7 @@ Public NotInheritable Class DialogCloser
 
     ''' <summary>Types a text into the named control of the form.</summary>
     Public Shared Sub Enter(ByVal Form As Form, ByVal ControlName As String, ByVal Text As String)
-        Form.Controls.Find(ControlName, True).Single().Text = Text
+        Find(Of Control)(Form, ControlName).Text = Text
     End Sub
 
     ''' <summary>Lets the form's messages run until the condition holds, ten seconds at the most.</summary>
@@ -59,7 +63,7 @@ Public NotInheritable Class DialogCloser
 
     ''' <summary>The error mark that an error provider of the form shows at the named control, "" where there is none.</summary>
     Public Shared Function ErrorText(ByVal Form As Form, ByVal ControlName As String) As String
-        Dim target As Control = Form.Controls.Find(ControlName, True).Single()
+        Dim target As Control = Find(Of Control)(Form, ControlName)
         Dim formType As Type = Form.GetType()
         Do While formType IsNot Nothing
             For Each field As Reflection.FieldInfo In formType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly)
@@ -73,7 +77,7 @@ Public NotInheritable Class DialogCloser
 
     ''' <summary>Clicks the named button or link of the form, as the user does.</summary>
     Public Shared Sub Click(ByVal Form As Form, ByVal ControlName As String)
-        Dim target As Control = Form.Controls.Find(ControlName, True).Single()
+        Dim target As Control = Find(Of Control)(Form, ControlName)
         If TypeOf target Is LinkLabel Then
             Dim link = DirectCast(target, LinkLabel)
             GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})

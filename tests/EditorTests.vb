@@ -27,14 +27,10 @@ Public Class EditorTests
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, {EventArgs.Empty})
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
-        Return DirectCast(Form.Controls.Find(Name, True).Single(), T)
-    End Function
-
     ''' <summary>Brings the tab of the named tree to the front and selects the node with this text, as the user
     ''' clicks them.</summary>
     Private Shared Function SelectNode(ByVal Form As Form, ByVal TreeName As String, ByVal NodeText As String) As TreeView
-        Dim tree As TreeView = Find(Of TreeView)(Form, TreeName)
+        Dim tree As TreeView = DialogCloser.Find(Of TreeView)(Form, TreeName)
         Dim page As Control = tree.Parent
         Do Until page Is Nothing OrElse TypeOf page Is TabPage
             page = page.Parent
@@ -54,14 +50,14 @@ Public Class EditorTests
     Private Shared Sub EnterAccount(ByVal Form As Form, ByVal First As String, ByVal Last As String, ByVal Login As String, ByVal Password As String)
         For Each box As KeyValuePair(Of String, String) In New Dictionary(Of String, String) From {
                 {"txtFirstName", First}, {"txtLastName", Last}, {"txtUserName", Login}, {"txtPassword", Password}, {"txtPasswordConfirm", Password}}
-            Assert.True(Find(Of TextBox)(Form, box.Key).Enabled)
+            Assert.True(DialogCloser.Find(Of TextBox)(Form, box.Key).Enabled)
             DialogCloser.Enter(Form, box.Key, box.Value)
         Next
     End Sub
 
     ''' <summary>Picks the item with this text from the named list, open to the user, as he does.</summary>
     Private Shared Sub Choose(ByVal Form As Form, ByVal ComboName As String, ByVal ItemText As String)
-        Dim list As ComboBox = Find(Of ComboBox)(Form, ComboName)
+        Dim list As ComboBox = DialogCloser.Find(Of ComboBox)(Form, ComboName)
         Assert.True(list.Enabled)
         list.SelectedIndex = list.FindStringExact(ItemText)
     End Sub
@@ -98,7 +94,7 @@ Public Class EditorTests
         Using window As New SecurityDialog(True, True)
             window.Show()
             Dim tree As TreeView = SelectNode(window, "tvType", NodeText)
-            Dim item As ToolStripItem = If(Find(Of ToolStrip)(window, "tsMain").Items(Command), tree.ContextMenuStrip.Items(Command))
+            Dim item As ToolStripItem = If(DialogCloser.Find(Of ToolStrip)(window, "tsMain").Items(Command), tree.ContextMenuStrip.Items(Command))
             Answer(If(item Is Nothing, Sub() GetType(TreeView).GetMethod("OnNodeMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(tree.SelectedNode, MouseButtons.Left, 2, tree.SelectedNode.Bounds.X + 2, tree.SelectedNode.Bounds.Y + 2)}), AddressOf item.PerformClick))
         End Using
     End Sub
@@ -139,19 +135,19 @@ Public Class EditorTests
         AddHandler SecurityBasics.SecurityAudit, audited
         FromWindow("Tester, omar", "double-click", Sub(click) Answer(Of UserEditor)(click, Sub(form)
             DialogCloser.Enter(form, "txtFirstName", "Omar")
-            Find(Of CheckBox)(form, "chkAdministrator").Checked = True
-            Find(Of CheckBox)(form, "chkIsActive").Checked = True
-            Find(Of CheckBox)(form, "chkWindowsAuth").Checked = True
-            Find(Of CheckBox)(form, "chkNextLogin").Checked = True
-            Find(Of CheckBox)(form, "chkUserCannotChangePassword").Checked = True
-            Dim neverExpires As CheckBox = Find(Of CheckBox)(form, "chkPWNeverExpires")
-            Dim mustChange As CheckBox = Find(Of CheckBox)(form, "chkNextLogin")
+            DialogCloser.Find(Of CheckBox)(form, "chkAdministrator").Checked = True
+            DialogCloser.Find(Of CheckBox)(form, "chkIsActive").Checked = True
+            DialogCloser.Find(Of CheckBox)(form, "chkWindowsAuth").Checked = True
+            DialogCloser.Find(Of CheckBox)(form, "chkNextLogin").Checked = True
+            DialogCloser.Find(Of CheckBox)(form, "chkUserCannotChangePassword").Checked = True
+            Dim neverExpires As CheckBox = DialogCloser.Find(Of CheckBox)(form, "chkPWNeverExpires")
+            Dim mustChange As CheckBox = DialogCloser.Find(Of CheckBox)(form, "chkNextLogin")
             locked = neverExpires.Checked AndAlso Not neverExpires.Enabled AndAlso Not mustChange.Checked AndAlso Not mustChange.Enabled
-            Find(Of CheckBox)(form, "chkDeactivateAfter").Checked = True
-            Find(Of DateTimePicker)(form, "dtDeactivateAfter").Value = deactivation
-            Find(Of CheckBox)(form, "chkSessionTimout").Checked = True
-            Find(Of NumericUpDown)(form, "nudHours").Value = 1
-            Find(Of NumericUpDown)(form, "nudMinutes").Value = 45
+            DialogCloser.Find(Of CheckBox)(form, "chkDeactivateAfter").Checked = True
+            DialogCloser.Find(Of DateTimePicker)(form, "dtDeactivateAfter").Value = deactivation
+            DialogCloser.Find(Of CheckBox)(form, "chkSessionTimout").Checked = True
+            DialogCloser.Find(Of NumericUpDown)(form, "nudHours").Value = 1
+            DialogCloser.Find(Of NumericUpDown)(form, "nudMinutes").Value = 45
             DialogCloser.Click(form, "cmdSave")
         End Sub))
         RemoveHandler SecurityBasics.SecurityAudit, audited
@@ -192,7 +188,7 @@ Public Class EditorTests
             Toggle(form, "tvPermissions", "Printing")
             Choose(form, "cboAction", "Read Only")
             SelectNode(form, "tvPermissions", "Print")
-            printActions = Find(Of ComboBox)(form, "cboAction").Items.Cast(Of DataRowView)().Select(Function(r) r("Description").ToString()).ToArray()
+            printActions = DialogCloser.Find(Of ComboBox)(form, "cboAction").Items.Cast(Of DataRowView)().Select(Function(r) r("Description").ToString()).ToArray()
             Choose(form, "cboRestriction", "Office hours")
             DialogCloser.Click(form, "cmdSave")
         End Sub))
@@ -326,11 +322,11 @@ Public Class EditorTests
     ''' <summary>In a copy dialog, chooses the existing destination listed under this name, after a turn to "Create new"
     ''' and back, as a user changing his mind does.</summary>
     Private Shared Sub PickExisting(ByVal Dialog As Form, ByVal ListName As String, ByVal Name As String)
-        Find(Of RadioButton)(Dialog, "rdoCopyExisting").Checked = True
-        Find(Of ListView)(Dialog, ListName).Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(1).Text = Name).Selected = True
-        Find(Of RadioButton)(Dialog, "rdoCreateNew").Checked = True
-        Find(Of RadioButton)(Dialog, "rdoCopyExisting").Checked = True
-        Assert.True(Find(Of Button)(Dialog, "cmdOK").Enabled)
+        DialogCloser.Find(Of RadioButton)(Dialog, "rdoCopyExisting").Checked = True
+        DialogCloser.Find(Of ListView)(Dialog, ListName).Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(1).Text = Name).Selected = True
+        DialogCloser.Find(Of RadioButton)(Dialog, "rdoCreateNew").Checked = True
+        DialogCloser.Find(Of RadioButton)(Dialog, "rdoCopyExisting").Checked = True
+        Assert.True(DialogCloser.Find(Of Button)(Dialog, "cmdOK").Enabled)
     End Sub
 
     ' Job 25, from the security window's tree menu: a user's options, roles and own permissions are copied to a new
@@ -346,7 +342,7 @@ Public Class EditorTests
         UserTests.SaveNewUser("lena", "Wq7$zLr4")
         _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (1, 1), (1, 2), (2, 1)")
         _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action, up_Restriction) VALUES (1, 4, 1, 1), (2, 3, 2, 0)")
-        Copy(Of UserCopyDialog, UserEditor)("Tester, omar", "cmType_UserCopy", Sub(dialog) Find(Of RadioButton)(dialog, "rdoCreateNew").Checked = True,
+        Copy(Of UserCopyDialog, UserEditor)("Tester, omar", "cmType_UserCopy", Sub(dialog) DialogCloser.Find(Of RadioButton)(dialog, "rdoCreateNew").Checked = True,
             Sub(form)
                 EnterAccount(form, "Nina", "Berg", "nina", "Zt5&vBn8")
                 DialogCloser.Click(form, "cmdSave")
@@ -374,7 +370,7 @@ Public Class EditorTests
     ' stored blocked when its category is made read-only.
     <Fact>
     Public Sub RoleSettingsAreCopiedToNewAndExistingRoles()
-        Copy(Of RoleCopyDialog, RoleEditor)("Managers", "cmType_RoleCopy", Sub(dialog) Find(Of RadioButton)(dialog, "rdoCreateNew").Checked = True,
+        Copy(Of RoleCopyDialog, RoleEditor)("Managers", "cmType_RoleCopy", Sub(dialog) DialogCloser.Find(Of RadioButton)(dialog, "rdoCreateNew").Checked = True,
             Sub(form)
                 DialogCloser.Enter(form, "txtRole", "Deputies")
                 DialogCloser.Click(form, "cmdSave")
@@ -388,7 +384,7 @@ Public Class EditorTests
                 Return
                 End If
                 SelectNode(form, "tvPermissions", "Print")
-                printActions = Find(Of ComboBox)(form, "cboAction").Items.Count
+                printActions = DialogCloser.Find(Of ComboBox)(form, "cboAction").Items.Count
                 SelectNode(form, "tvPermissions", "Printing")
                 Choose(form, "cboAction", "Read Only")
                 DialogCloser.Click(form, "cmdSave")

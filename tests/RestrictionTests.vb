@@ -12,10 +12,6 @@ Public Class RestrictionTests
         _Db.Dispose()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
-        Return DirectCast(Form.Controls.Find(Name, True).Single(), T)
-    End Function
-
     ''' <summary>Opens the set editor as SecurityDialog does (RestrictionPK -1 for a new set) and lets Work use it; a
     ''' dialog Work leaves open is closed (Cancel).</summary>
     Private Shared Function ShowEditor(ByVal RestrictionPK As Integer, ByVal IsCopy As Boolean, ByVal Work As Action(Of RestrictionEditor)) As DialogResult
@@ -33,23 +29,23 @@ Public Class RestrictionTests
     ''' <summary>Sets the item editor's days, start and end (hh:mm), workstation and action.</summary>
     Private Shared Sub FillItem(ByVal Item As RestrictionItemEditor, ByVal Days As DaysOfWeek, ByVal Start As String, ByVal [End] As String, ByVal Workstation As String, Optional ByVal Action As PermissionAction = PermissionAction.Blocked)
         For Each day As DayOfWeek In [Enum].GetValues(GetType(DayOfWeek))
-            Find(Of CheckBox)(Item, "ck" & day.ToString().Substring(0, 3)).Checked = (Days And (1 << day)) <> 0
+            DialogCloser.Find(Of CheckBox)(Item, "ck" & day.ToString().Substring(0, 3)).Checked = (Days And (1 << day)) <> 0
         Next
         Dim startTime As TimeSpan = TimeSpan.Parse(Start)
         Dim endTime As TimeSpan = TimeSpan.Parse([End])
-        Find(Of NumericUpDown)(Item, "nudStartHours").Value = startTime.Hours
-        Find(Of NumericUpDown)(Item, "nudStartMinutes").Value = startTime.Minutes
-        Find(Of NumericUpDown)(Item, "nudEndHours").Value = endTime.Hours
-        Find(Of NumericUpDown)(Item, "nudEndMinutes").Value = endTime.Minutes
+        DialogCloser.Find(Of NumericUpDown)(Item, "nudStartHours").Value = startTime.Hours
+        DialogCloser.Find(Of NumericUpDown)(Item, "nudStartMinutes").Value = startTime.Minutes
+        DialogCloser.Find(Of NumericUpDown)(Item, "nudEndHours").Value = endTime.Hours
+        DialogCloser.Find(Of NumericUpDown)(Item, "nudEndMinutes").Value = endTime.Minutes
         DialogCloser.Enter(Item, "txtWorkstation", Workstation)
-        Find(Of ComboBox)(Item, "cboAction").SelectedValue = CInt(Action)
+        DialogCloser.Find(Of ComboBox)(Item, "cboAction").SelectedValue = CInt(Action)
     End Sub
 
     ''' <summary>Opens the item editor with the set editor's button (Add, or Edit on list row Row), lets Work fill it
     ''' and clicks its OK. Returns the error marks of a refused item ("" when it closed with OK); that one is cancelled.</summary>
     Private Shared Function AnswerItem(ByVal Editor As RestrictionEditor, ByVal Row As Integer, ByVal Work As Action(Of RestrictionItemEditor)) As String
         Dim marks As String = String.Empty
-        If Row >= 0 Then Find(Of ListView)(Editor, "lvItems").Items(Row).Selected = True
+        If Row >= 0 Then DialogCloser.Find(Of ListView)(Editor, "lvItems").Items(Row).Selected = True
         DialogCloser.Answer(Of RestrictionItemEditor)(Sub() DialogCloser.Click(Editor, If(Row < 0, "cmdAddItem", "cmdEditItem")),
             Sub(item)
                 Work(item)
@@ -67,12 +63,12 @@ Public Class RestrictionTests
 
     ''' <summary>The list's rows as the set editor shows them: days, start, end, workstation, action.</summary>
     Private Shared Function Listed(ByVal Editor As RestrictionEditor) As String()
-        Return (From row As ListViewItem In Find(Of ListView)(Editor, "lvItems").Items
+        Return (From row As ListViewItem In DialogCloser.Find(Of ListView)(Editor, "lvItems").Items
                 Select String.Join(" ", From cell As ListViewItem.ListViewSubItem In row.SubItems Select cell.Text)).ToArray()
     End Function
 
     Private Shared Function Title(ByVal Item As RestrictionItemEditor) As String
-        Return Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.GradientFormHeader)(Item, "GradientFormHeader1").Title
+        Return DialogCloser.Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.GradientFormHeader)(Item, "GradientFormHeader1").Title
     End Function
 
     ''' <summary>The stored items of a set, "days start-end workstation action" each, in the order they were added.</summary>
@@ -128,13 +124,13 @@ Public Class RestrictionTests
         Dim nameShown As String = Nothing
         Dim titleShown As String = Nothing
         Assert.Equal(DialogResult.OK, ShowEditor(pk, False, Sub(form)
-            nameShown = Find(Of TextBox)(form, "txtName").Text
+            nameShown = DialogCloser.Find(Of TextBox)(form, "txtName").Text
             AnswerItem(form, 0, Sub(item)
-                                    endShown = Find(Of NumericUpDown)(item, "nudEndHours").Value
+                                    endShown = DialogCloser.Find(Of NumericUpDown)(item, "nudEndHours").Value
                                     titleShown = Title(item)
                                     DialogCloser.Enter(item, "txtWorkstation", "PC-?")
                                 End Sub)
-            Find(Of ListView)(form, "lvItems").Items(1).Selected = True
+            DialogCloser.Find(Of ListView)(form, "lvItems").Items(1).Selected = True
             DialogCloser.Click(form, "cmdDeleteItem")
             DialogCloser.Enter(form, "txtName", "Evenings")
             DialogCloser.Click(form, "cmdSave")
@@ -157,7 +153,7 @@ Public Class RestrictionTests
         Dim nameShown As String = Nothing
         Dim shown As String() = Nothing
         Assert.Equal(DialogResult.OK, ShowEditor(source, True, Sub(form)
-            nameShown = Find(Of TextBox)(form, "txtName").Text
+            nameShown = DialogCloser.Find(Of TextBox)(form, "txtName").Text
             shown = Listed(form)
             DialogCloser.Enter(form, "txtName", "Office hours (lab)")
             DialogCloser.Click(form, "cmdSave")
@@ -246,8 +242,8 @@ Public Class RestrictionTests
         Dim pixels As New List(Of Boolean)
         ShowEditor(pk, False, Sub(form)
             For Each workstation As String In {"*", "LAB-*"}
-                Find(Of ComboBox)(form, "cboWorkstation").SelectedItem = workstation
-                Dim picture As System.Drawing.Bitmap = DirectCast(Find(Of PictureBox)(form, "picContext").Image, System.Drawing.Bitmap)
+                DialogCloser.Find(Of ComboBox)(form, "cboWorkstation").SelectedItem = workstation
+                Dim picture As System.Drawing.Bitmap = DirectCast(DialogCloser.Find(Of PictureBox)(form, "picContext").Image, System.Drawing.Bitmap)
                 ' The 289-pixel picture is centred in the 296-pixel box; the morning is x 20 to 152, row n at 13 n.
                 pixels.Add(picture.GetPixel(3 + 80, 13 * 2 + 6).ToArgb() = blocked)
                 pixels.Add(picture.GetPixel(3 + 80, 13 * 3 + 6).ToArgb() = blocked)

@@ -41,7 +41,7 @@ Public Class SecurityDialogTests
     End Sub
 
     Private Function Find(Of T As Control)(ByVal Name As String) As T
-        Return DirectCast(_Dialog.Controls.Find(Name, True).Single(), T)
+        Return DialogCloser.Find(Of T)(_Dialog, Name)
     End Function
 
     Private Shared Function Text(ByVal Key As String) As String
@@ -339,6 +339,7 @@ Public Class SecurityDialogTests
         _Db.Execute("INSERT INTO SFSPermissions (pm_sproj_pk, pm_Key, pm_Category) VALUES (1, 'Stock.View', 'Stock'), (1, 'Stock.Count', 'Stock'), (1, 'Till.Open', 'Till')")
         _Db.Execute("INSERT INTO SFSRoles (rl_sproj_pk, rl_Role) VALUES (1, 'Staff')")
         _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 1, 2), (1, 2, 2)")
+        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk) VALUES (1, 1)")
         Open(New SecurityDialog(1, Properties, Function(project, item, category, copy)
                                                    Calls.Add(project & "/" & item & "/" & category & "/" & copy)
                                                    Return New SecurityDialogPermissionEditor(item, Changes.Dequeue())
@@ -390,8 +391,8 @@ Public Class SecurityDialogTests
         Assert.Equal({"Cash [Permission Category]", "  Till.Close [Permission]", "  Till.Count [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)).Take(3))
     End Sub
 
-    ' Job 35 and 36: in design time a permission's key is copied to the clipboard, a permission is deleted with the
-    ' roles' links to it, and a whole category after its question is answered Yes.
+    ' Job 35 and 36: in design time a permission's key is copied to the clipboard, a permission is deleted with its
+    ' links to roles and users, and a whole category after its question is answered Yes.
     <Fact>
     Public Sub DesignTimeCopiesAKeyAndDeletesAPermissionAndACategory()
         OpenDesignTime(New List(Of String), New Queue(Of Action(Of BusinessObjects.SFSPermissionsBO)))
@@ -401,7 +402,7 @@ Public Class SecurityDialogTests
 
         DialogCloser.AnswerMessage(Sub() ToolItem("tsMain_PermissionDelete").PerformClick(), "cmdYes")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSPermissions WHERE pm_Key = 'Stock.View'"))
-        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRolesXPermissions WHERE rp_pm_pk = 1"))
+        Assert.Equal(0L, Scalar("SELECT (SELECT COUNT(*) FROM SFSRolesXPermissions WHERE rp_pm_pk = 1) + (SELECT COUNT(*) FROM SFSUsersXPermissions WHERE up_pm_pk = 1)"))
         Assert.Equal({"Stock [Permission Category]", "  Stock.Count [Permission]", "Till [Permission Category]", "  Till.Open [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)))
 
         SelectNode(Text("SFSTText - Permissions"), "Stock")

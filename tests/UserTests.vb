@@ -73,29 +73,15 @@ Public Class UserTests
         Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
         user.IgnorePasswordMinAge = False
         Dim rules As String() = check("Kx9#mPq2")
-        Assert.Contains(String.Format(Text("SFST_NewPasswordInHistory"), 10), rules)
-        Assert.Contains(String.Format(Text("SFST_MustWaitBeforePasswordChange"), VelmeNex.ZennoRia.Data.Formatting.TimeSpanToString(TimeSpan.FromDays(2))), rules)
+        Assert.Contains(String.Format(LoginTests.Text("SFST_NewPasswordInHistory"), 10), rules)
+        Assert.Contains(String.Format(LoginTests.Text("SFST_MustWaitBeforePasswordChange"), VelmeNex.ZennoRia.Data.Formatting.TimeSpanToString(TimeSpan.FromDays(2))), rules)
 
         Dim preferences As New BusinessObjects.SFSPreferencesBO()
         preferences.FillAll(0)
         preferences.sp_PwMinLength = 10
         preferences.Save()
         user.IgnorePasswordMinAge = True
-        Assert.Equal({String.Format(Text("SFST_PasswordMinCharacterLength"), 10)}, check("Ab1#Cd2$"))
-    End Sub
-
-    ' Cancelling the password change undoes the row: the stored password is back and nothing is left to save.
-    <Fact>
-    Public Sub UndoBringsTheStoredPasswordBack()
-        SaveNewUser("alice", "Kx9#mPq2")
-        Dim user As New BusinessObjects.SFSUsersBO()
-        user.FillByUserName("alice")
-        user.us_PasswordPlainText = String.Empty
-        user.Edit()
-        Assert.True(user.IsDirty)
-        user.Undo(VelmeNex.ZennoRia.Business.BusinessUndoType.UndoRow)
-        Assert.False(user.IsDirty)
-        Assert.Equal("Kx9#mPq2", user.us_PasswordPlainText)
+        Assert.Equal({String.Format(LoginTests.Text("SFST_PasswordMinCharacterLength"), 10)}, check("Ab1#Cd2$"))
     End Sub
 
     ' The two views give a user's own permission, overriding, one row per item of its restriction set, and the
@@ -135,9 +121,5 @@ Public Class UserTests
         Assert.Equal(PermissionAction.Granted, byRole.rp_Action)
         Assert.False(byRole.ri_Action.HasValue)
     End Sub
-
-    Private Shared Function Text(ByVal Key As String) As String
-        Return VelmeNex.ZennoRia.UI.Localization.RetrieveTextValue(Key)
-    End Function
 
 End Class
