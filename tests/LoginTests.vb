@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 and 2: signing in through the login dialog (Login.ShowLoginAndAuthUser), driven through its own
+''' <summary>Jobs 1, 2, 5 and 6: signing in through the login dialog (Login.ShowLoginAndAuthUser), driven through its own
 ''' controls, on a database of its own.</summary>
 <Collection(TestDatabase.Collection)>
 Public Class LoginTests
@@ -102,6 +102,49 @@ Public Class LoginTests
         End Try
         Assert.Equal({Text("SFSM_PasswordAuthenticationFailed"), Text("SFSM_LoginAttemptsExceeded"), Text("SFSM_UserDeactivated"), Text("SFSM_LoginPermissionDenied")}, messages)
         Assert.Equal(SecurityAuditAction.UserDeactivated, Assert.Single(audits))
+    End Sub
+
+    ' Job 5: the prompt's type must be a form (or ILoginFormExtended) that implements ILoginForm; a factory, when set,
+    ' makes the prompt in the type's place.
+    <Fact>
+    Public Sub PromptComesFromTheFactoryAndItsTypeMustBeALoginForm()
+        Assert.Throws(Of SecurityException)(Sub() Login.LoginFormType = GetType(String))
+        Assert.Throws(Of SecurityException)(Sub() Login.LoginFormType = GetType(Form))
+        Assert.Equal(GetType(LoginForm), Login.LoginFormType)
+        Dim made As LoginForm = Nothing
+        Dim shown As LoginForm = Nothing
+        Login.LoginFormFactoryCallback = Function()
+                                             made = New LoginForm()
+                                             Return made
+                                         End Function
+        Try
+            DialogCloser.Answer(Of LoginForm)(Sub() Login.ShowLoginAndAuthUser(True),
+                                              Sub(form)
+                                                  shown = form
+                                                  DialogCloser.Click(form, "cmdExit")
+                                              End Sub)
+        Finally
+            Login.LoginFormFactoryCallback = Nothing
+        End Try
+        Assert.Same(made, shown)
+    End Sub
+
+    ' Job 6: while the prompt is open IsLoginFormShown says so, and KillLoginForm closes it even where Exit is not
+    ' allowed: the sign-in ends without a user.
+    <Fact>
+    Public Sub KilledPromptClosesWithoutAUser()
+        SecurityBasics.CurrentUser = Nothing
+        Dim shown As Boolean
+        Dim signedIn As Boolean = True
+        DialogCloser.Answer(Of LoginForm)(Sub() signedIn = Login.ShowLoginAndAuthUser(False),
+                                          Sub(form)
+                                              shown = Login.IsLoginFormShown
+                                              Login.KillLoginForm()
+                                          End Sub)
+        Assert.True(shown)
+        Assert.False(signedIn)
+        Assert.False(Login.IsLoginFormShown)
+        Assert.Null(SecurityBasics.CurrentUser)
     End Sub
 
     ' A user whose "must change password" flag is set is told so and made to change it (Cancel is off): a new

@@ -122,4 +122,28 @@ Public Class UserTests
         Assert.False(byRole.ri_Action.HasValue)
     End Sub
 
+    ' Job 15: the users who hold a key with an action, by their own assignment or a role, and every active
+    ' administrator; a user's names by key (cached until a user is saved), the built-in users' and "unknown" for keys
+    ' no user has.
+    <Fact>
+    Public Sub HostFindsUsersByPermissionAndNamesByKey()
+        For Each name As String In {"amy", "ben", "cal", "dan"}
+            Dim user As BusinessObjects.SFSUsersBO = NewUser(name, "Kx9#mPq2")
+            user.us_IsAdministrator = name = "dan"
+            Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
+        Next
+        _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('Orders.Edit')")
+        _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks'), ('Temps')")
+        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 1, 2), (2, 1, 1)")
+        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (2, 1), (3, 2)")
+        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (1, 1, 2)")
+        Dim holders As New BusinessObjects.SFSUsersBO()
+        holders.FillWithAllUsersByPermissionKey("Orders.Edit", PermissionAction.Granted)
+        Assert.Equal({"amy", "ben", "dan"}, holders.GetEnumerable().Cast(Of BusinessObjects.SFSUsersBO)().Select(Function(u) u.us_Username).OrderBy(Function(n) n).ToArray())
+        Assert.Equal("ben", BusinessObjects.SFSUsersBO.RetrieveUserName(2))
+        Assert.Equal("Tester, ben", BusinessObjects.SFSUsersBO.RetrieveFullName(2, True))
+        Assert.Equal("Administrator", BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.AdministratorUserPk))
+        Assert.Equal("unknown", BusinessObjects.SFSUsersBO.RetrieveDisplayName(9))
+    End Sub
+
 End Class
