@@ -19,12 +19,7 @@ Public Class SecurityDialogTests
     ''' Orders.Edit (2) and Reports.Run (3, blocked with the default message); roles Clerks (1), Managers (2) and Temps (3);
     ''' the restriction set Office hours (1) with an item for every workstation and one for PC1.</summary>
     Private Sub Seed()
-        For Each name As String In {"bob", "alice", "carol", "dave"}
-            Dim user As BusinessObjects.SFSUsersBO = UserTests.NewUser(name, "Kx9#mPq2")
-            user.us_IsInactive = name = "carol"
-            user.us_IsAdministrator = name = "dave"
-            Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
-        Next
+        UserTests.SaveUsers({"bob", "alice", "carol", "dave"}, "dave", "carol")
         _Db.Execute("INSERT INTO SFSPermissions (pm_Key, pm_Category, pm_Description, pm_BlockedAction) VALUES ('Orders.View', 'Orders', 'See orders', 0), ('Orders.Edit', 'Orders', 'Change orders', 0), ('Reports.Run', 'Reports', 'Run reports', 1)")
         _Db.Execute("INSERT INTO SFSRestrictions (rs_Name, rs_Description) VALUES ('Office hours', 'Weekdays')")
         _Db.Execute("INSERT INTO SFSRestrictionItems (ri_rs_pk, ri_Action, ri_DaysOfWeek, ri_StartTime, ri_EndTime, ri_Workstation) VALUES (1, 2, 62, 480, 1020, '*'), (1, 1, 62, 480, 720, 'PC1')")

@@ -28,6 +28,16 @@ Public Class UserTests
         Return user
     End Function
 
+    ''' <summary>Saves users under these names (pks from 1 in their order); one may be an administrator, one inactive.</summary>
+    Friend Shared Sub SaveUsers(ByVal Names As String(), ByVal Administrator As String, Optional ByVal Inactive As String = Nothing)
+        For Each name As String In Names
+            Dim user As BusinessObjects.SFSUsersBO = NewUser(name, "Kx9#mPq2")
+            user.us_IsInactive = name = Inactive
+            user.us_IsAdministrator = name = Administrator
+            Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
+        Next
+    End Sub
+
     ''' <summary>The rules a business object's row breaks: each one's text key, else its text.</summary>
     Friend Shared Function Broken(ByVal BusinessObject As VelmeNex.ZennoRia.Business.BusinessLayer) As String()
         Return BusinessObject.BrokenRules.Select(Function(r) If(r.LocalizationKey.Length > 0, r.LocalizationKey, r.Description)).ToArray()
@@ -127,11 +137,7 @@ Public Class UserTests
     ' no user has.
     <Fact>
     Public Sub HostFindsUsersByPermissionAndNamesByKey()
-        For Each name As String In {"amy", "ben", "cal", "dan"}
-            Dim user As BusinessObjects.SFSUsersBO = NewUser(name, "Kx9#mPq2")
-            user.us_IsAdministrator = name = "dan"
-            Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
-        Next
+        SaveUsers({"amy", "ben", "cal", "dan"}, "dan")
         _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('Orders.Edit')")
         _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks'), ('Temps')")
         _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 1, 2), (2, 1, 1)")
