@@ -242,7 +242,7 @@ Public Class EditorTests
         SecurityBasics.ShowExtendedInformationLink = True
         SecurityBasics.SetExtendedInformation = Sub(pk) extended = pk
         UserEditor.ValidateCallback = Function(users, usersXRoles, roles, usersXPermissions, permissions, restrictions)
-            vetoed.Add(users.us_FirstName & usersXRoles.Count)
+            vetoed.Add(users.us_FirstName & usersXRoles.Count & roles.Count)
             Return False
         End Function
         RoleEditor.ValidateCallback = Function(roles, rolesXPermissions, permissions, restrictions)
@@ -268,7 +268,7 @@ Public Class EditorTests
             SecurityBasics.ShowExtendedInformationLink = False
             SecurityBasics.SetExtendedInformation = Nothing
         End Try
-        Assert.Equal({"Omar1", "Cashiers2"}, vetoed)
+        Assert.Equal({"Omar12", "Cashiers2"}, vetoed)
         Assert.Equal(omar.us_pk, extended)
         Assert.Equal("omar - Clerks", Rows("SELECT (SELECT us_FirstName FROM SFSUsers) || ' - ' || (SELECT rl_Role FROM SFSRoles WHERE rl_pk = 1) AS r"))
         Assert.Equal("", Rows("SELECT ur_pk AS r FROM SFSUsersXRoles"))

@@ -68,12 +68,13 @@ Public Class LicensingTests
         Assert.Equal("Product Not Activated!", ShowAndClick(LicenseInfo.WindowStyle.Application, Nothing, "lnkCancel"))
     End Sub
 
-    ' Shows the window, clicks the link and returns the window's heading.
+    ' Shows the window, clicks the link and returns the window's heading (marked where the link is not whole in it).
     Private Shared Function ShowAndClick(ByVal Style As LicenseInfo.WindowStyle, ByVal Service As EditorService, ByVal Link As String) As String
         Dim heading As String = Nothing
         DialogCloser.Answer(Of Form)(Sub() LicenseInfo.ShowNotActivatedWindow(Style, Service),
                                      Sub(shown)
                                          heading = shown.Controls.Find("Label1", True).Single().Text
+                                         If shown.Controls.Find(Link, True).Single().Bottom > shown.ClientSize.Height Then heading &= " (link cut off)"
                                          DialogCloser.Click(shown, Link)
                                      End Sub)
         Return heading

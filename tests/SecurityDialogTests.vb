@@ -260,7 +260,7 @@ Public Class SecurityDialogTests
     End Sub
 
     ' Job 32 and 41: Delete on a selected role or restriction set asks first; No keeps it, Yes removes it from the
-    ' database and the tree.
+    ' database and the tree, a set with its items, and the permissions that named the set are left without one.
     <Fact>
     Public Sub DeletingARoleOrARestrictionSetRemovesIt()
         Seed()
@@ -274,7 +274,22 @@ Public Class SecurityDialogTests
         SelectNode(Text("SFSTText - Restriction Sets"), "Office hours")
         DialogCloser.AnswerMessage(Sub() MenuItem("cmType_RestrictionDelete").PerformClick(), "cmdYes")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM SFSRestrictions"))
+        Assert.Equal(0L, Scalar("SELECT (SELECT COUNT(*) FROM SFSRestrictionItems) + (SELECT COUNT(*) FROM SFSUsersXPermissions WHERE up_Restriction <> 0) + (SELECT COUNT(*) FROM SFSRolesXPermissions WHERE rp_Restriction <> 0)"))
         Assert.Empty(Find(Of TreeView)("tvType").Nodes(4).Nodes)
+    End Sub
+
+    ' Job 38, from the Restriction Sets node: the set added there is listed at once and selected.
+    <Fact>
+    Public Sub AddedRestrictionSetIsListedAtOnce()
+        Open(New SecurityDialog())
+        SelectNode(Text("SFSTText - Restriction Sets"))
+        DialogCloser.Answer(Of RestrictionEditor)(Sub() ToolItem("tsMain_RestrictionAdd").PerformClick(), Sub(editor)
+            DialogCloser.Enter(editor, "txtName", "Weekends")
+            DialogCloser.Click(editor, "cmdSave")
+        End Sub)
+        Assert.Equal({"Weekends |  [Restriction]"}, Rows(2))
+        Assert.Equal(Text("SFSTLabel - Items:") & " 1", StatusText("ssMain", "ssLabel"))
+        Assert.True(Find(Of ListView)("lvDetail").Items(0).Selected)
     End Sub
 
     ' Job 42: Edit, change, Save stores the preferences and publishes them (audited); Cancel after a change shows and

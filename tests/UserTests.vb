@@ -110,6 +110,7 @@ Public Class UserTests
         ownPermissions.up_us_pk = user.us_pk
         ownPermissions.up_pm_pk = 1
         ownPermissions.up_Action = PermissionAction.Granted
+        Assert.Equal("ben Tester", BusinessObjects.SFSUsersBO.RetrieveFullName(2, False))
         ownPermissions.up_Restriction = 1
         Dim userRoles As New BusinessObjects.SFSUsersXRolesBO() With {.ParentBusinessObject = user}
         userRoles.NewRow()

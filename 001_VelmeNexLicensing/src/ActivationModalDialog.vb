@@ -6,6 +6,8 @@ Public Class ActivationModalDialog
 
     Private Sub ActivationModalDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         My.Computer.Audio.PlaySystemSound(System.Media.SystemSounds.Asterisk)
+        ' The designer sets the client size before the border, which Mono then takes out of it: the links would be cut off.
+        Me.ClientSize = New Size(304, 216)
     End Sub
 
     Private Sub lnkActivate_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkActivate.LinkClicked

@@ -190,7 +190,7 @@ Partial Class SecurityDialog
         If (TreeItem.ItemType = Item.ItemType) Then
             Select Case Item.ItemType
 
-                Case NodeType.UsersBase, NodeType.RolesBase, NodeType.PermissionsBase, NodeType.Preferences
+                Case NodeType.UsersBase, NodeType.RolesBase, NodeType.PermissionsBase, NodeType.RestrictionsBase, NodeType.Preferences
                     tvType.SelectedNode = SearchNode
                     Result = True
                 Case NodeType.PermissionsCategory

@@ -286,7 +286,7 @@ Public Class UserEditor
     End Sub
 
     Private Sub CreateRolesNodes(ParentNode As TreeNode)
-        Dim sourceRoles As New SFSRolesBO
+        Dim sourceRoles As SFSRolesBO = RolesBO
         sourceRoles.FillAll(_ProjectPK)
         If sourceRoles.MoveFirst Then
             Do
@@ -301,8 +301,6 @@ Public Class UserEditor
                 _RolesNodes.Add(sourceRoles.rl_pk, oNode)
             Loop While sourceRoles.MoveNext()
         End If
-
-        sourceRoles.Dispose()
     End Sub
 
     Private Sub DeleteUsersXPermissions(ItemPk As Integer)

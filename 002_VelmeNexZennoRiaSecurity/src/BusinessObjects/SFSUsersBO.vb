@@ -757,7 +757,7 @@ Partial Public Class SFSUsersBO
 
 	Private Shared _cachedUsernames As New Dictionary(Of Integer, String)
 	Private Shared _cachedDisplayNames As New Dictionary(Of Integer, String)
-	Private Shared _cachedFullNames As New Dictionary(Of Integer, String)
+	Private Shared _cachedFullNames As New Dictionary(Of Tuple(Of Integer, Boolean), String)
 
 	''' <summary>
 	''' Get the DisplayName based upon the UserPK.  Only retrieves once, then returns the 
@@ -795,7 +795,7 @@ Partial Public Class SFSUsersBO
 	Public Shared Function RetrieveFullName(ByVal UserPK As Integer, ByVal LastNameFirst As Boolean) As String
 		Dim fullName As String = Nothing
 		SyncLock _cachedFullNames
-			If Not _cachedFullNames.TryGetValue(UserPK, fullName) Then
+			If Not _cachedFullNames.TryGetValue(Tuple.Create(UserPK, LastNameFirst), fullName) Then
 				Using bizUsers As New SFSUsersBO
 					bizUsers.FillByPrimaryKey(UserPK)
 					If bizUsers.IsEmpty Then
@@ -807,10 +807,10 @@ Partial Public Class SFSUsersBO
 							fullName = "unknown"
 						End If
 					Else
-						fullName = bizUsers.us_FullName
+						fullName = ParseName(bizUsers.us_FirstName, bizUsers.us_MiddleName, bizUsers.us_LastName, LastNameFirst)
 					End If
 				End Using
-				_cachedFullNames.Add(UserPK, fullName)
+				_cachedFullNames.Add(Tuple.Create(UserPK, LastNameFirst), fullName)
 			End If
 		End SyncLock
 

@@ -104,6 +104,13 @@ CREATE TABLE SFSRestrictionItems (
     ri_CreatedBy INT NOT NULL DEFAULT 0,
     ri_CreatedAt DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP,
     ri_Version INT NOT NULL DEFAULT 0);
+-- A deleted restriction set takes its items with it, and the assignments that named it are left with none (0).
+CREATE TRIGGER SFSRestrictionsDeleted AFTER DELETE ON SFSRestrictions
+BEGIN
+    DELETE FROM SFSRestrictionItems WHERE ri_rs_pk = OLD.rs_pk;
+    UPDATE SFSUsersXPermissions SET up_Restriction = 0 WHERE up_Restriction = OLD.rs_pk;
+    UPDATE SFSRolesXPermissions SET rp_Restriction = 0 WHERE rp_Restriction = OLD.rs_pk;
+END;
 -- A user's own permission assignments, one row per restriction item of the assigned restriction set.
 -- ri_Action is NULL when the assignment has no restriction item (the business objects read it as Nothing);
 -- the other ri_* columns are then 0 or '', since their typed properties do not accept NULL.
