@@ -22,11 +22,6 @@ Public Class EditorTests
         _Db.Dispose()
     End Sub
 
-    ''' <summary>Activates the form as the user's click does: the bare X server of the tests has no window manager to do it.</summary>
-    Private Shared Sub Activate(ByVal Form As Form)
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Form, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Brings the tab of the named tree to the front and selects the node with this text, as the user
     ''' clicks them.</summary>
     Private Shared Function SelectNode(ByVal Form As Form, ByVal TreeName As String, ByVal NodeText As String) As TreeView
@@ -71,11 +66,11 @@ Public Class EditorTests
         Next
     End Function
 
-    ''' <summary>Answers the dialog of type T that Show brings up, activated, with Reply.</summary>
+    ''' <summary>Answers the dialog of type T that Show brings up with Reply, once the window manager has activated it.</summary>
     Private Shared Sub Answer(Of T As Form)(ByVal Show As Action, ByVal Reply As Action(Of T))
-        DialogCloser.Answer(Of T)(Show, Sub(form)
-            Activate(form)
-            Reply(form)
+        DialogCloser.Answer(Of T)(Show, Sub(dialog)
+            DialogCloser.WaitFor(Function() Form.ActiveForm Is dialog)
+            Reply(dialog)
         End Sub)
     End Sub
 
