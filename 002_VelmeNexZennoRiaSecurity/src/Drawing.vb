@@ -375,8 +375,8 @@ Public Class Drawing
         saturday = 0
     End Select
 
-    ' Day is a row index (0 to 6), and row 0 is the culture's first weekday. With a Monday-first
-    ' culture, 6 gives Sunday. Any other value returns an empty string.
+    ' Day is the day's place (0 to 6) in the culture's week, 0 being its first weekday. With a
+    ' Monday-first culture, 6 gives Sunday. Any other value returns an empty string.
     Select Case Day
       Case sunday
         label = (CType(dtFormat, System.Globalization.DateTimeFormatInfo)).GetShortestDayName(DayOfWeek.Sunday)

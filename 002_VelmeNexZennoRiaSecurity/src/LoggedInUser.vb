@@ -20,14 +20,14 @@ Public Class LoggedInUser
 
         Using own As New BusinessObjects.SFSUserPermissionInfoBO
             own.FillByUser(_UserPK)
-            For Each perm As KeyValuePair(Of String, Permission) In ReadPermissions(own, "up_Action", Function() own.pm_Key)
+            For Each perm As KeyValuePair(Of String, Permission) In ReadPermissions(own, "up_Action", Nothing)
                 _UserPermissions.Add(perm.Key, perm.Value)
             Next
         End Using
         Using roles As New BusinessObjects.SFSUserRolePermissionInfoBO
             roles.FillByUser(_UserPK)
             ' Rows are keyed by role and permission, so each role gives its own Permission.
-            For Each perm As KeyValuePair(Of String, Permission) In ReadPermissions(roles, "rp_Action", Function() roles.rl_pk & vbTab & roles.pm_Key)
+            For Each perm As KeyValuePair(Of String, Permission) In ReadPermissions(roles, "rp_Action", "rl_pk")
                 Dim key As String = perm.Key.Substring(perm.Key.IndexOf(vbTab) + 1)
                 If Not _RolePermissions.ContainsKey(key) Then _RolePermissions.Add(key, New List(Of Permission))
                 _RolePermissions(key).Add(perm.Value)
@@ -38,13 +38,14 @@ Public Class LoggedInUser
     ''' <summary>
     ''' One Permission per key from a view's rows: the assigned action is the default, and each restriction item
     ''' of the assigned restriction set (ri_Action has a value) is a context whose action applies inside its days,
-    ''' its start and end minute and its workstation pattern.
+    ''' its start and end minute and its workstation pattern. With a RoleField the key is that field, a tab and pm_Key.
     ''' </summary>
-    Private Shared Function ReadPermissions(ByVal Rows As Business.BusinessLayer, ByVal ActionField As String, ByVal KeyOf As Func(Of String)) As Dictionary(Of String, Permission)
+    Private Shared Function ReadPermissions(ByVal Rows As Business.BusinessLayer, ByVal ActionField As String, ByVal RoleField As String) As Dictionary(Of String, Permission)
         Dim permissions As New Dictionary(Of String, Permission)(StringComparer.OrdinalIgnoreCase)
         If Rows.MoveFirst() Then
             Do
-                Dim key As String = KeyOf()
+                Dim key As String = CStr(Rows("pm_Key"))
+                If RoleField IsNot Nothing Then key = CStr(Rows(RoleField)) & vbTab & key
                 Dim denied As DeniedActions = CType(Rows("pm_BlockedAction"), DeniedActions)
                 Dim msgOrKey As String = CStr(Rows("pm_BlockedMsgOrKey"))
                 If Not permissions.ContainsKey(key) Then
@@ -82,7 +83,12 @@ Public Class LoggedInUser
         If _IsAdministrator OrElse String.IsNullOrEmpty(Key) Then Return PermissionInfo.GrantedInfo
         If _UserPermissions.ContainsKey(Key) Then Return _UserPermissions(Key).GetInfoForContext()
         If _RolePermissions.ContainsKey(Key) Then
-            Return _RolePermissions(Key).Select(Function(p) p.GetInfoForContext()).OrderByDescending(Function(i) i.Action).First()
+            Dim highest As PermissionInfo = Nothing
+            For Each perm As Permission In _RolePermissions(Key)
+                Dim info As PermissionInfo = perm.GetInfoForContext()
+                If highest Is Nothing OrElse info.Action > highest.Action Then highest = info
+            Next
+            Return highest
         End If
         Return New PermissionInfo(PermissionAction.Blocked)
     End Function

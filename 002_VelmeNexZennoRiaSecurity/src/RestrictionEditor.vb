@@ -7,6 +7,7 @@ Public Class RestrictionEditor
 
     Private ReadOnly _RestrictionPK As Integer
 
+#Region " Constructors "
     ''' <param name="RestrictionPK">The set to edit, or -1 for a new one.</param>
     Public Sub New(ByVal ProjectPK As Integer, ByVal RestrictionPK As Integer)
         Me.New(ProjectPK, RestrictionPK, False)
@@ -46,14 +47,18 @@ Public Class RestrictionEditor
             Restrictions.Edit()
         End If
     End Sub
+#End Region
+
+#Region " Form Events "
 
     ''' <summary>Lists the items, each with its key in the Tag, and enables Edit and Delete for a selected one.</summary>
     Private Sub LoadItems()
         lvItems.Items.Clear()
         For Each item As BusinessObjects.SFSRestrictionItemsBO In RestrictionItems.GetEnumerable()
-            Dim days As IEnumerable(Of String) = From d As DayOfWeek In [Enum].GetValues(GetType(DayOfWeek))
-                                                 Where (item.ri_DaysOfWeek And (1 << d)) <> 0
-                                                 Select Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetAbbreviatedDayName(d)
+            Dim days As New List(Of String)
+            For Each d As DayOfWeek In [Enum].GetValues(GetType(DayOfWeek))
+                If (item.ri_DaysOfWeek And (1 << d)) <> 0 Then days.Add(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.GetAbbreviatedDayName(d))
+            Next
             lvItems.Items.Add(New ListViewItem(New String() {String.Join(" ", days), TimeText(item.ri_StartTime), TimeText(item.ri_EndTime), item.ri_Workstation, Tools.Common.GetEnumDisplayValue(item.ri_Action)}) With {.Tag = item.ri_pk})
         Next
         lvItems_SelectedIndexChanged(lvItems, EventArgs.Empty)
@@ -104,7 +109,12 @@ Public Class RestrictionEditor
     Private Sub RestrictionEditor_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         LoadItems()
         ' The workstations the items name, and "*", sorted: the first one is shown.
-        cboWorkstation.Items.AddRange((From item As BusinessObjects.SFSRestrictionItemsBO In RestrictionItems.GetEnumerable() Select item.ri_Workstation).Concat({"*"}).Distinct().OrderBy(Function(w) w).ToArray())
+        Dim workstations As New List(Of String) From {"*"}
+        For Each item As BusinessObjects.SFSRestrictionItemsBO In RestrictionItems.GetEnumerable()
+            If Not workstations.Contains(item.ri_Workstation) Then workstations.Add(item.ri_Workstation)
+        Next
+        workstations.Sort()
+        cboWorkstation.Items.AddRange(workstations.ToArray())
         cboWorkstation.SelectedIndex = 0
     End Sub
 
@@ -150,5 +160,7 @@ Public Class RestrictionEditor
         MyBase.OnHelpRequested(hevent)
         SecurityBasics.RequestSecurityHelp(Me, SecurityHelpTopics.Restrictions)
     End Sub
+
+#End Region
 
 End Class

@@ -76,8 +76,8 @@ Public Class RoleEditor
 		' Set up to add/edit
 		If IsCopy Then
 
-			' Only the copy path sets this. It makes the ParentFormLoading handlers skip their
-			' fills, which would otherwise replace the copied permission rows.
+			' Only the copy path sets this. It makes the RolesXPermissionsBO ParentFormLoading handler
+			' skip its fill, which would otherwise replace the copied permission rows.
 			_IsCopy = IsCopy
 
 			If ExistingRolePK < 1 Then
@@ -658,9 +658,7 @@ Public Class RoleEditor
 	Private Sub PermissionsBO_ParentFormLoading() Handles PermissionsBO.ParentFormLoading
 
 		' The permission list is read in every mode: the rows a copy builds are in RolesXPermissionsBO.
-		If PermissionsBO.IsEmpty Then
-			PermissionsBO.FillAll(_ProjectPK)
-		End If
+		PermissionsBO.FillAll(_ProjectPK)
 
 	End Sub
 

@@ -3,6 +3,7 @@ Imports VelmeNex.ZennoRia.Data
 Imports VelmeNex.ZennoRia.Configuration
 Imports VelmeNex.ZennoRia.UI
 Imports VelmeNex.ZennoRia.UI.Windows.Forms
+Imports VelmeNex.ZennoRia.Security.Windows.Forms
 Imports VelmeNex.ZennoRia.Security.BusinessObjects
 
 Partial Public Class SecurityDialog

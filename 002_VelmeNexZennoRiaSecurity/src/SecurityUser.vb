@@ -2,10 +2,7 @@
 Public MustInherit Class SecurityUser
 
     Protected Sub New(ByVal LoginTime As DateTime)
-        Me.LoginTime = LoginTime
     End Sub
-
-    Public ReadOnly Property LoginTime() As DateTime
 
     ''' <summary>The us_pk recorded in the rows this user creates.</summary>
     Public MustOverride ReadOnly Property UserPK() As Integer

@@ -4,8 +4,8 @@ Namespace Cryptography
     Public NotInheritable Class MD5Methods
 
         ''' <summary>
-        ''' Upper-case hexadecimal MD5 of the text's UTF-8 bytes, each byte written without a leading zero
-        ''' (as the 31-character registration keys show). An empty text gives an empty hash.
+        ''' Upper-case hexadecimal MD5 of the text's UTF-8 bytes, each byte written without a leading zero.
+        ''' An empty text gives an empty hash.
         ''' </summary>
         Public Shared Function CreateMD5HashHex(ByVal input As String) As String
             If String.IsNullOrEmpty(input) Then Return String.Empty

@@ -4,12 +4,10 @@
 Namespace VelmeNex.ZennoRia.Win32.Fusion
 
     Public Enum AssemblyCommitFlags
-        [Default] = 1
         Force = 2
     End Enum
 
     Public Enum AssemblyCacheUninstallDisposition
-        Unknown = 0
         Uninstalled = 1
         AlreadyUninstalled = 3
     End Enum
@@ -26,14 +24,7 @@ Namespace VelmeNex.ZennoRia.Win32.Fusion
     ''' <summary>Who holds an installed assembly.</summary>
     Public Class InstallReference
         Public Sub New(ByVal GuidScheme As Guid, ByVal Identifier As String, ByVal Description As String)
-            Me.GuidScheme = GuidScheme
-            Me.Identifier = Identifier
-            Me.Description = Description
         End Sub
-
-        Public ReadOnly Property GuidScheme As Guid
-        Public ReadOnly Property Identifier As String
-        Public ReadOnly Property Description As String
     End Class
 
     Public NotInheritable Class AssemblyCache
