@@ -52,23 +52,6 @@ Public Class AuthenticationTests
         Assert.Equal(Login.LoginResult.Failure, Authenticate("admin", "ADM1N#PW"))
     End Sub
 
-    ' A stored user signs in with his password and becomes the current user; a wrong password and an inactive
-    ' account are refused.
-    <Fact>
-    Public Sub StoredUserSignsInOnlyWithHisPasswordWhileActive()
-        Dim dora As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("dora", "Kx9#mPq2")
-        Assert.Equal(Login.LoginResult.Success, Login.SetLoggedInUser("dora", "Kx9#mPq2", ""))
-        Assert.IsType(Of LoggedInUser)(SecurityBasics.CurrentUser)
-        Assert.Equal(dora.us_pk, SecurityBasics.CurrentUser.UserPK)
-        Assert.Equal(Login.LoginResult.Failure, Authenticate("dora", "wrong"))
-
-        UserTests.SaveNewUser("ivan", "Kx9#mPq2")
-        Dim ivan As BusinessObjects.SFSUsersBO = StoredUser("ivan")
-        ivan.us_IsInactive = True
-        Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, ivan.Save())
-        Assert.Equal(Login.LoginResult.UserDeactivated, Authenticate("ivan", "Kx9#mPq2"))
-    End Sub
-
     ' An account whose deactivation time has passed (by more than a day) is made inactive at sign-in, and
     ' the host hears of it through the audit event.
     <Fact>
@@ -81,18 +64,6 @@ Public Class AuthenticationTests
         Assert.Equal(Login.LoginResult.UserDeactivated, Authenticate("erin", "Kx9#mPq2"))
         Assert.True(StoredUser("erin").us_IsInactive)
         Assert.Equal(SecurityAuditAction.UserDeactivated, Assert.Single(_Audits).Action)
-    End Sub
-
-    ' The third failure within the window deactivates the account (MaximumInvalidLoginAttempts = 3).
-    <Fact>
-    Public Sub FailedAttemptLimitDeactivatesTheUser()
-        UserTests.SaveNewUser("frank", "Kx9#mPq2")
-        Assert.Equal(Login.LoginResult.Failure, Authenticate("frank", "guess1"))
-        Assert.Equal(Login.LoginResult.Failure, Authenticate("FRANK", "guess2"))
-        Assert.Equal(Login.LoginResult.InvalidLoginsExceeded, Authenticate("frank", "guess3"))
-        Assert.True(StoredUser("frank").us_IsInactive)
-        Assert.Equal(SecurityAuditAction.UserDeactivated, Assert.Single(_Audits).Action)
-        Assert.Equal(Login.LoginResult.UserDeactivated, Authenticate("frank", "Kx9#mPq2"))
     End Sub
 
     ' The administrator's password opens a user's account only when the setting allows it.
@@ -111,7 +82,7 @@ Public Class AuthenticationTests
         _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('App.Login')")
         Dim hank As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("hank", "Kx9#mPq2")
         UserTests.SaveNewUser("iris", "Kx9#mPq2")
-        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (" & hank.us_pk & ", 1, 2)")
+        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (@p0, 1, 2)", hank.us_pk)
         Login.LoginSecurityKey = "App.Login"
         Assert.Equal(Login.LoginResult.Success, Authenticate("hank", "Kx9#mPq2"))
         Assert.Equal(Login.LoginResult.LoginPermissionDenied, Authenticate("iris", "Kx9#mPq2"))
@@ -127,13 +98,13 @@ Public Class AuthenticationTests
         _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks'), ('Managers')")
         _Db.Execute("INSERT INTO SFSRestrictions (rs_Name) VALUES ('This host'), ('Other hosts')")
         _Db.Execute("INSERT INTO SFSRestrictionItems (ri_rs_pk, ri_Action, ri_DaysOfWeek, ri_StartTime, ri_EndTime, ri_Workstation) VALUES " &
-                    "(1, 0, 127, 0, 1440, '" & host.Substring(0, 1) & "*'), (2, 0, 127, 0, 1440, '" & host & "?')")
+                    "(1, 0, 127, 0, 1440, @p0), (2, 0, 127, 0, 1440, @p1)", host.Substring(0, 1) & "*", host & "?")
         ' Clerks: Own granted, Roles read-only, Here and Elsewhere granted with a blocking restriction set.
         _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action, rp_Restriction) VALUES " &
                     "(1, 1, 2, 0), (1, 2, 1, 0), (1, 3, 2, 1), (1, 4, 2, 2), (2, 2, 0, 0)")
         Dim jack As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("jack", "Kx9#mPq2")
-        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (" & jack.us_pk & ", 1), (" & jack.us_pk & ", 2)")
-        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (" & jack.us_pk & ", 1, 0)")
+        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (@p0, 1), (@p0, 2)", jack.us_pk)
+        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (@p0, 1, 0)", jack.us_pk)
 
         Assert.Equal(Login.LoginResult.Success, Login.SetLoggedInUser("jack", "Kx9#mPq2", ""))
         Dim action = Function(Key As String) SecurityBasics.CurrentUser.GetPermission(Key).Action

@@ -163,7 +163,7 @@ Public Class EditorTests
     <Fact>
     Public Sub RolesCheckedAndUncheckedAreSaved()
         Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
-        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (" & omar.us_pk & ", 1)")
+        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (@p0, 1)", omar.us_pk)
         Assert.Equal(DialogResult.OK, Edit(New UserEditor(0, omar.us_pk), Sub(form)
             Toggle(form, "tvRoles", "Clerks")
             Toggle(form, "tvRoles", "Managers")

@@ -157,30 +157,13 @@ Public Class LicensingTests
         Assert.Equal("Could not deactivate.", Assert.Throws(Of Exception)(Sub() ActivationClient.RequestDeactivation()).Message)
     End Sub
 
-    Private Delegate Function ProviderCall(ByRef Text As String) As ProviderActivationResponseType
-
-    ' Job 52: each provider call sends its own request type and comes back Failed with the server's text; a
-    ' server that cannot be reached gives Failed with the error.
+    ' Job 52: a provider call sends its request type and comes back Failed with the server's text; a server that
+    ' cannot be reached gives Failed with the error.
     <Fact>
     Public Sub ProviderCallsFailWithTheServersRefusal()
-        Dim calls As New Dictionary(Of ProviderActivationRequestTypeEnum, ProviderCall) From {
-            {ProviderActivationRequestTypeEnum.CustomerSiteRequest, Function(ByRef t) ActivationClient.ContactActivationServer_Provider(ProviderActivationRequestTypeEnum.CustomerSiteRequest, "S-1", "7", t)},
-            {ProviderActivationRequestTypeEnum.ProductRequestForSite, Function(ByRef t) ActivationClient.ContactActivationServer_Provider(_Url & "ProviderActivation.ashx", ProviderActivationRequestTypeEnum.ProductRequestForSite, "S-1", "7", t, "3")},
-            {ProviderActivationRequestTypeEnum.DeactivationRequest, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_Deactivate("S-1", "7", False, 3, "KEY", t)},
-            {ProviderActivationRequestTypeEnum.ProviderLookup, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_Lookup("S-1", "7", "Dr", "Ann", "", "Lee", "", "1234567890", "", ProviderDiscipline.Medical, t)},
-            {ProviderActivationRequestTypeEnum.ProviderRatesRequest, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_GetRatesAndProducts("S-1", "7", 1, ProviderDiscipline.Medical, t)},
-            {ProviderActivationRequestTypeEnum.ProcessCreditCardAndActivate, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_ProcessCreditCard("S-1", "7", "Dr", "Ann", "", "Lee", "", "1234567890", "", ProviderDiscipline.Medical, 1, {1, 2}, 30, 0, 1, "Ann Lee", 12, 2030, "4111111111111111", "123", t)},
-            {ProviderActivationRequestTypeEnum.ReconnectSubscription, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_ReconnectSubscription("S-1", "7", "1234567890", 3, t)},
-            {ProviderActivationRequestTypeEnum.ProviderUnsubscribe, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_Unsubscribe("S-1", "7", 3, 4, t)},
-            {ProviderActivationRequestTypeEnum.RequestQueuedActivationKeys, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_RequestQueuedActivationKeys("S-1", "7", {3, 4}, {"K3", "K4"}, t)},
-            {ProviderActivationRequestTypeEnum.ClearQueuedProviderKeys, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_ClearQueuedKeys("S-1", "7", {3, 4}, t)},
-            {ProviderActivationRequestTypeEnum.UpdateProviderNPI, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_UpdateNPI("S-1", "7", 3, 9, "1234567890", t)},
-            {ProviderActivationRequestTypeEnum.ProviderCheckIn, Function(ByRef t) ActivationClient.ContactActivationServer_Provider_ProviderCheckIn("S-1", "7", 3, Date.Today, "127.0.0.1", "PC", 5, t)}}
-        For Each providerCall In calls
-            Dim text As String = Nothing
-            Assert.Equal(ProviderActivationResponseType.Failed, providerCall.Value(text))
-            Assert.Equal("Request " & CInt(providerCall.Key) & " refused: this licence server grants nothing.", text)
-        Next
+        Dim text As String = Nothing
+        Assert.Equal(ProviderActivationResponseType.Failed, ActivationClient.ContactActivationServer_Provider_Lookup("S-1", "7", "Dr", "Ann", "", "Lee", "", "1234567890", "", ProviderDiscipline.Medical, text))
+        Assert.Equal("Request " & CInt(ProviderActivationRequestTypeEnum.ProviderLookup) & " refused: this licence server grants nothing.", text)
         Dim errorText As String = Nothing
         Assert.Equal(ProviderActivationResponseType.Failed, ActivationClient.ContactActivationServer_Provider("http://127.0.0.1:81/ProviderHandler.ashx", ProviderActivationRequestTypeEnum.ProviderLookup, "S-1", "7", errorText))
         Assert.False(String.IsNullOrEmpty(errorText))

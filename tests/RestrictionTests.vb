@@ -74,11 +74,11 @@ Public Class RestrictionTests
     ''' <summary>The stored items of a set, "days start-end workstation action" each, in the order they were added.</summary>
     Private Function Stored(ByVal RestrictionPK As Integer) As String
         Return CStr(_Db.Execute("SELECT group_concat(ri_DaysOfWeek || ' ' || ri_StartTime || '-' || ri_EndTime || ' ' || ri_Workstation || ' ' || ri_Action, '; ') " &
-                                "FROM (SELECT * FROM SFSRestrictionItems WHERE ri_rs_pk = " & RestrictionPK & " ORDER BY ri_pk)"))
+                                "FROM (SELECT * FROM SFSRestrictionItems WHERE ri_rs_pk = @p0 ORDER BY ri_pk)", RestrictionPK))
     End Function
 
     Private Function KeyOf(ByVal Name As String) As Integer
-        Return CInt(_Db.Execute("SELECT rs_pk FROM SFSRestrictions WHERE rs_Name = '" & Name & "'"))
+        Return CInt(_Db.Execute("SELECT rs_pk FROM SFSRestrictions WHERE rs_Name = @p0", Name))
     End Function
 
     ''' <summary>Adds a set in the editor: a name, the items AddItems adds, Save. Returns its key.</summary>
@@ -108,7 +108,7 @@ Public Class RestrictionTests
         Assert.Equal("Add New Restriction Item", titleShown)
         Assert.Equal("", marks)
         Assert.Equal({"Mon Tue Wed Thu Fri 08:00 17:00 * Blocked", "Sat 09:00 24:00 LAB-* Granted"}, shown)
-        Assert.Equal("Office hours|Weekdays only|0", _Db.Execute("SELECT rs_Name || '|' || rs_Description || '|' || rs_sproj_pk FROM SFSRestrictions WHERE rs_pk = " & pk))
+        Assert.Equal("Office hours|Weekdays only|0", _Db.Execute("SELECT rs_Name || '|' || rs_Description || '|' || rs_sproj_pk FROM SFSRestrictions WHERE rs_pk = @p0", pk))
         Assert.Equal("62 480-1020 * 0; 64 540-1440 LAB-* 2", Stored(pk))
     End Sub
 
@@ -291,9 +291,9 @@ Public Class RestrictionTests
         Dim pk As Integer = NewSet("Closed today", Sub(editor) AddItem(editor, today, "00:00", "00:00", "*"))
         _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('Post')")
         _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks')")
-        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action, rp_Restriction) VALUES (1, 1, 2, " & pk & ")")
+        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action, rp_Restriction) VALUES (1, 1, 2, @p0)", pk)
         Dim jack As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("jack", "Kx9#mPq2")
-        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (" & jack.us_pk & ", 1)")
+        _Db.Execute("INSERT INTO SFSUsersXRoles (ur_us_pk, ur_rl_pk) VALUES (@p0, 1)", jack.us_pk)
         Dim post = Function() As PermissionAction
                        Assert.Equal(Login.LoginResult.Success, Login.SetLoggedInUser("jack", "Kx9#mPq2", ""))
                        Return SecurityBasics.CurrentUser.GetPermission("Post").Action

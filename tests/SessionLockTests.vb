@@ -135,7 +135,7 @@ Public Class SessionLockTests
         _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('Ledger')")
         SaveUser("lena", TimeSpan.Zero)
         Dim mark As BusinessObjects.SFSUsersBO = SaveUser("mark", TimeSpan.Zero)
-        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (" & mark.us_pk & ", 1, " & CInt(PermissionAction.Granted) & ")")
+        _Db.Execute("INSERT INTO SFSUsersXPermissions (up_us_pk, up_pm_pk, up_Action) VALUES (@p0, 1, @p1)", mark.us_pk, CInt(PermissionAction.Granted))
         Dim ledger As Form = ShowWindow("Ledger")
         Dim notes As Form = ShowWindow("")
 

@@ -22,9 +22,14 @@ Public NotInheritable Class TestDatabase
         SecurityBasics.CurrentUser = New AdminUser(Now)
     End Sub
 
-    ''' <summary>Runs SQL of the test's own on the database (as another program would change it).</summary>
-    Public Function Execute(ByVal Sql As String) As Object
-        Return Source.ExecuteScalar(New Microsoft.Data.SqlClient.SqlCommand(Sql))
+    ''' <summary>Runs SQL of the test's own on the database (as another program would change it), with the values
+    ''' bound to its parameters @p0, @p1 and so on.</summary>
+    Public Function Execute(ByVal Sql As String, ByVal ParamArray Values() As Object) As Object
+        Dim command As New Microsoft.Data.SqlClient.SqlCommand(Sql)
+        For i As Integer = 0 To Values.Length - 1
+            command.Parameters.AddWithValue("@p" & i, Values(i))
+        Next
+        Return Source.ExecuteScalar(command)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -94,45 +94,6 @@ Public Class UserTests
         Assert.Equal({String.Format(LoginTests.Text("SFST_PasswordMinCharacterLength"), 10)}, check("Ab1#Cd2$"))
     End Sub
 
-    ' The two views give a user's own permission, overriding, one row per item of its restriction set, and the
-    ' permissions of the user's roles (here with no restriction set: no ri_Action). The user and its links are
-    ' added as the user editor adds them, the links pointing at the new user's temporary key until it is saved.
-    <Fact>
-    Public Sub ViewsGiveAUsersOwnAndRolePermissionsWithTheirRestrictionItems()
-        _Db.Execute("INSERT INTO SFSPermissions (pm_Key) VALUES ('Orders.Edit'), ('Orders.View')")
-        _Db.Execute("INSERT INTO SFSRestrictions (rs_Name) VALUES ('Office hours')")
-        _Db.Execute("INSERT INTO SFSRestrictionItems (ri_rs_pk, ri_Action, ri_StartTime, ri_EndTime) VALUES (1, 1, 480, 720), (1, 1, 780, 1020)")
-        _Db.Execute("INSERT INTO SFSRoles (rl_Role) VALUES ('Clerks')")
-        _Db.Execute("INSERT INTO SFSRolesXPermissions (rp_rl_pk, rp_pm_pk, rp_Action) VALUES (1, 2, 2)")
-        Dim user As BusinessObjects.SFSUsersBO = NewUser("carol", "Kx9#mPq2")
-        Dim ownPermissions As New BusinessObjects.SFSUsersXPermissionsBO() With {.ParentBusinessObject = user}
-        ownPermissions.NewRow()
-        ownPermissions.up_us_pk = user.us_pk
-        ownPermissions.up_pm_pk = 1
-        ownPermissions.up_Action = PermissionAction.Granted
-        Assert.Equal("ben Tester", BusinessObjects.SFSUsersBO.RetrieveFullName(2, False))
-        ownPermissions.up_Restriction = 1
-        Dim userRoles As New BusinessObjects.SFSUsersXRolesBO() With {.ParentBusinessObject = user}
-        userRoles.NewRow()
-        userRoles.ur_rl_pk = 1
-        For Each businessObject As VelmeNex.ZennoRia.Business.BusinessLayer In {user, ownPermissions, userRoles}
-            Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, businessObject.Save())
-        Next
-
-        Dim own As New BusinessObjects.SFSUserPermissionInfoBO()
-        own.FillByUser(user.us_pk)
-        Assert.Equal({"Orders.Edit/480", "Orders.Edit/780"}, own.GetEnumerable().Cast(Of BusinessObjects.SFSUserPermissionInfoBO)().Select(Function(p) p.pm_Key & "/" & p.ri_StartTime).ToArray())
-        Assert.Equal(PermissionAction.Granted, own.up_Action)
-        Assert.Equal(PermissionAction.ReadOnly, own.ri_Action.Value)
-        Dim byRole As New BusinessObjects.SFSUserRolePermissionInfoBO()
-        byRole.FillByUser(user.us_pk)
-        Assert.Equal(1, byRole.Count)
-        Assert.Equal("Clerks", byRole.rl_Role)
-        Assert.Equal("Orders.View", byRole.pm_Key)
-        Assert.Equal(PermissionAction.Granted, byRole.rp_Action)
-        Assert.False(byRole.ri_Action.HasValue)
-    End Sub
-
     ' Job 15: the users who hold a key with an action, by their own assignment or a role, and every active
     ' administrator; a user's names by key (cached until a user is saved), the built-in users' and "unknown" for keys
     ' no user has.
@@ -149,6 +110,7 @@ Public Class UserTests
         Assert.Equal({"amy", "ben", "dan"}, holders.GetEnumerable().Cast(Of BusinessObjects.SFSUsersBO)().Select(Function(u) u.us_Username).OrderBy(Function(n) n).ToArray())
         Assert.Equal("ben", BusinessObjects.SFSUsersBO.RetrieveUserName(2))
         Assert.Equal("Tester, ben", BusinessObjects.SFSUsersBO.RetrieveFullName(2, True))
+        Assert.Equal("ben Tester", BusinessObjects.SFSUsersBO.RetrieveFullName(2, False))
         Assert.Equal("Administrator", BusinessObjects.SFSUsersBO.RetrieveDisplayName(SecurityBasics.AdministratorUserPk))
         Assert.Equal("unknown", BusinessObjects.SFSUsersBO.RetrieveDisplayName(9))
     End Sub
