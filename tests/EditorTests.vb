@@ -70,6 +70,7 @@ Public Class EditorTests
     Private Shared Sub Answer(Of T As Form)(ByVal Show As Action, ByVal Reply As Action(Of T))
         DialogCloser.Answer(Of T)(Show, Sub(dialog)
             DialogCloser.WaitFor(Function() Form.ActiveForm Is dialog)
+            Application.DoEvents()
             Reply(dialog)
         End Sub)
     End Sub
