@@ -39,7 +39,7 @@ Namespace BusinessObjects
 			'
 			'RequiredFields
 			'
-			RequiredFields.AddRange(New Business.RequiredField() {fldSFSProjectsBOName})
+			RequiredFields.AddRange(New Business.RequiredField() {fldSFSProjectsBOName, fldSFSProjectsBOSecurityKey})
 			'
 			'SFSProjectsBO
 			'
