@@ -130,20 +130,23 @@ Public Class LoginTests
     End Sub
 
     ' Job 6: while the prompt is open IsLoginFormShown says so, and KillLoginForm closes it even where Exit is not
-    ' allowed: the sign-in ends without a user.
+    ' allowed: the sign-in ends without a user, and the prompt it made is disposed.
     <Fact>
     Public Sub KilledPromptClosesWithoutAUser()
         SecurityBasics.CurrentUser = Nothing
         Dim shown As Boolean
         Dim signedIn As Boolean = True
+        Dim prompt As LoginForm = Nothing
         DialogCloser.Answer(Of LoginForm)(Sub() signedIn = Login.ShowLoginAndAuthUser(False),
                                           Sub(form)
+                                              prompt = form
                                               shown = Login.IsLoginFormShown
                                               Login.KillLoginForm()
                                           End Sub)
         Assert.True(shown)
         Assert.False(signedIn)
         Assert.False(Login.IsLoginFormShown)
+        Assert.True(prompt.IsDisposed)
         Assert.Null(SecurityBasics.CurrentUser)
     End Sub
 

@@ -176,6 +176,7 @@ Public Class Login
         Select Case Result
             Case LoginResult.Failure
 
+                If _LoginDelayTimer IsNot Nothing Then _LoginDelayTimer.Dispose()
                 _LoginDelayTimer = New System.Threading.Timer(AddressOf InvalidLoginDelayTick, DateTime.Now, New TimeSpan(0, 0, 0), New TimeSpan(0, 0, 1))
                 loginForm.ShowAuthFailedMessage()
                 ReEnable = False
@@ -438,13 +439,14 @@ Public Class Login
                     If String.IsNullOrEmpty(Password) Then
                         rc = LoginResult.Failure
                     Else
-                        Dim userdomain As New System.DirectoryServices.DirectoryEntry("LDAP://" & Domain, Username, Password)
-                        Try
-                            Dim Guid As System.Guid = userdomain.Guid
-                            rc = LoginResult.Success
-                        Catch ex As Exception
-                            rc = LoginResult.Failure
-                        End Try
+                        Using userdomain As New System.DirectoryServices.DirectoryEntry("LDAP://" & Domain, Username, Password)
+                            Try
+                                Dim Guid As System.Guid = userdomain.Guid
+                                rc = LoginResult.Success
+                            Catch ex As Exception
+                                rc = LoginResult.Failure
+                            End Try
+                        End Using
                     End If
                 ElseIf SecurityBasics.AllowAdministratorPasswordToLoginToUserAccounts AndAlso
                        Not String.IsNullOrEmpty(SecurityBasics.AdministratorPassword) AndAlso
@@ -471,12 +473,18 @@ Public Class Login
         ElseIf rc = LoginResult.Failure Then
             Dim count As Integer
 
-            _FailedLogins.Add(Date.Now, Username)
-            For Each logindate As Date In _FailedLogins.Keys
-                If logindate > Date.Now - SecurityBasics.MaximumInvalidLoginAttemptsTime AndAlso Username.Equals(_FailedLogins(logindate), StringComparison.OrdinalIgnoreCase) Then
-                    count += 1
-                End If
-            Next
+            SyncLock _FailedLogins
+                Dim stamp As Date = Date.Now
+                Do While _FailedLogins.ContainsKey(stamp)
+                    stamp = stamp.AddTicks(1)
+                Loop
+                _FailedLogins.Add(stamp, Username)
+                For Each logindate As Date In _FailedLogins.Keys
+                    If logindate > Date.Now - SecurityBasics.MaximumInvalidLoginAttemptsTime AndAlso Username.Equals(_FailedLogins(logindate), StringComparison.OrdinalIgnoreCase) Then
+                        count += 1
+                    End If
+                Next
+            End SyncLock
 
             'If the number of invalid logins reaches the allowed maximum, the user is deactivated
             '---------------------------------------------------------
@@ -624,6 +632,19 @@ Public Class Login
         SyncLock _LoginLock
             _IsLoginFormShown = False
 
+            If _CurrentLoginForm Is _LoginForm Then
+                RemoveHandler _LoginForm.AttemptLogin, AddressOf AttemptLogin
+                If form1 IsNot Nothing Then
+                    RemoveHandler form1.FormClosing, AddressOf LoginFormClosing
+                    If alreadyVisibleLoginForm Is Nothing Then
+                        If _LoginDelayTimer IsNot Nothing Then _LoginDelayTimer.Dispose()
+                        form1.Dispose()
+                    End If
+                ElseIf form2 IsNot Nothing Then
+                    RemoveHandler form2.FormClosing, AddressOf LoginFormClosing
+                End If
+            End If
+
             SessionLock.ReportLastLoginAttemptResult(dlgResult)
             SessionLock.ResumeSessionMonitoring()
             Return dlgResult = System.Windows.Forms.DialogResult.OK
@@ -648,8 +669,6 @@ Public Class Login
     ''' <returns>True if the password is successfully changed, false otherwise.</returns>
     ''' <exception cref="ArgumentNullException">Thrown if the User value (business object) is nothing.</exception>
     Public Shared Function ShowPasswordChangeForm(User As BusinessObjects.SFSUsersBO, preventCancel As Boolean) As Boolean
-        Dim form As New PasswordChangeDialog
-
         If User Is Nothing Then
             Throw New ArgumentNullException(NameOf(User))
         End If
@@ -659,6 +678,8 @@ Public Class Login
 
             Return True
         End If
+
+        Dim form As New PasswordChangeDialog
 
         form._OldPassword = User.us_PasswordPlainText
         User.us_ConfirmPassword = String.Empty
