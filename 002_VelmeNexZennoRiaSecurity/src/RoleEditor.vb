@@ -390,11 +390,12 @@ Public Class RoleEditor
 			picContext.Image = Nothing
 
 		Else
-			Dim g As Graphics = Graphics.FromImage(image)
-			Drawing.DrawInitialImage(g, RolesXPermissionsBO.rp_Action)
-			Drawing.DrawContext(g, Context, RolesXPermissionsBO.rp_Restriction)
-			Drawing.DrawGrid(g)
-			Drawing.DrawLabels(g, Font)
+			Using g As Graphics = Graphics.FromImage(image)
+				Drawing.DrawInitialImage(g, RolesXPermissionsBO.rp_Action)
+				Drawing.DrawContext(g, Context, RolesXPermissionsBO.rp_Restriction)
+				Drawing.DrawGrid(g)
+				Drawing.DrawLabels(g, Font)
+			End Using
 			Drawing.SetImageOnPictureBox(picContext, image)
 
 		End If
