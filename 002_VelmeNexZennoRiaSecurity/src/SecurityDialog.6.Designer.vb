@@ -16,17 +16,18 @@ Partial Class SecurityDialog
         End If
 
         'get the graphics context from the map
-        Dim Display As Graphics = Graphics.FromImage(Map)
+        Using Display As Graphics = Graphics.FromImage(Map)
 
-        'draw in the default background image
-        Drawing.DrawInitialImage(Display, True)
+            'draw in the default background image
+            Drawing.DrawInitialImage(Display, True)
 
-        'draw the context into the context image
-        Drawing.DrawContext(Display, Workstation, _CurrentSecurityItem.pkValue)
+            'draw the context into the context image
+            Drawing.DrawContext(Display, Workstation, _CurrentSecurityItem.pkValue)
 
-        'draw the grid & labels
-        Drawing.DrawGrid(Display)
-        Drawing.DrawLabels(Display, Font, True)
+            'draw the grid & labels
+            Drawing.DrawGrid(Display)
+            Drawing.DrawLabels(Display, Font, True)
+        End Using
 
         'finally set the picturebox image
         Drawing.SetImageOnPictureBox(picContext, Map)
