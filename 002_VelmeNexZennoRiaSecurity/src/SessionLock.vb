@@ -263,6 +263,7 @@ Public NotInheritable Class SessionLock
         RemoveHandler FormToUnlock.FormClosing, _LockedForms(FormToUnlock)
 
         FormToUnlock.Controls.Remove(_LockControls(FormToUnlock))
+        _LockControls(FormToUnlock).Dispose()
     End Sub
 
     Private Shared Sub RestoreForm(ByVal f As Form)
@@ -356,12 +357,13 @@ Public NotInheritable Class SessionLock
                             'Lock the form
                             If SecurityBasics.CurrentUser.GetPermission(bf.ViewSecurityKey).Action <> PermissionAction.Granted Then
                                 ' Any action other than Full locks the form. A form that is not a
-                                ' BaseForm, or whose refresh or permission check throws, is still
-                                ' made visible but is not locked.
+                                ' BaseForm is still made visible but is not locked; a BaseForm
+                                ' whose refresh or permission check throws is locked.
                                 LockForm(bf)
                             End If
                         Catch ex As Exception
                             'Skip this form if it's not a BaseForm
+                            If TypeOf Form Is BaseForm AndAlso Not _LockedForms.ContainsKey(Form) Then LockForm(Form)
                         End Try
 
                         'Make the form visible
