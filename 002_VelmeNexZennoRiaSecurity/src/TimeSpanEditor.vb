@@ -107,10 +107,10 @@ Public Class TimeSpanEditor
         Dim Minutes As Integer = 0
         Dim Seconds As Double = 0.0
 
-        If nudDays.Visible Then Days = CInt(nudDays.Value)
-        If nudHours.Visible Then Hours = CInt(nudHours.Value)
-        If nudMinutes.Visible Then Minutes = CInt(nudMinutes.Value)
-        If nudSeconds.Visible Then Seconds = CDbl(nudSeconds.Value)
+        If _ShowDays Then Days = CInt(nudDays.Value)
+        If _ShowHours Then Hours = CInt(nudHours.Value)
+        If _ShowMinutes Then Minutes = CInt(nudMinutes.Value)
+        If _ShowSeconds Then Seconds = CDbl(nudSeconds.Value)
 
         ' The fractional seconds become milliseconds: 4.25 gives 4 s and 250 ms. The seconds
         ' spinner has two decimal places, so nothing finer reaches this point.
@@ -175,7 +175,7 @@ Public Class TimeSpanEditor
 
     ''' <summary>
     ''' The Show* setters only reposition the spinners. Their visibility changes here, at the next
-    ''' paint, so GetValue sees a newly hidden unit only after that.
+    ''' paint; GetValue reads the Show* settings directly.
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         If nudDays.Visible <> _ShowDays Then
@@ -259,10 +259,10 @@ Public Class TimeSpanEditor
             Return _BusinessObject
         End Get
         Set(ByVal Value As BusinessLayerBase)
-            ' Clearing the business object removes this control from the old object's bound list.
+            ' Clearing or replacing the business object removes this control from the old object's bound list.
             ' Registration is skipped in the designer.
-            If Value Is Nothing AndAlso Not _BusinessObject Is Nothing Then _BusinessObject.RemoveFromListOfBoundControls(Me)
-            If Not Me.DesignMode AndAlso Not Value Is Nothing Then Value.AddToListOfBoundControls(Me)
+            If Not _BusinessObject Is Nothing AndAlso Not _BusinessObject Is Value Then _BusinessObject.RemoveFromListOfBoundControls(Me)
+            If Not Me.DesignMode AndAlso Not Value Is Nothing AndAlso Not Value Is _BusinessObject Then Value.AddToListOfBoundControls(Me)
             _BusinessObject = CType(Value, BusinessLayer)
         End Set
     End Property
