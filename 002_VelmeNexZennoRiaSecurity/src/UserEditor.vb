@@ -425,12 +425,13 @@ Public Class UserEditor
             Return
         End If
 
-        Dim gr As Graphics = Graphics.FromImage(theBMP)
-        ' Later drawing paints over earlier, so the grid and labels stay on top of the context.
-        Drawing.DrawInitialImage(gr, UsersXPermissionsBO.up_Action)
-        Drawing.DrawContext(gr, currentWS, UsersXPermissionsBO.up_Restriction)
-        Drawing.DrawGrid(gr)
-        Drawing.DrawLabels(gr, Font)
+        Using gr As Graphics = Graphics.FromImage(theBMP)
+            ' Later drawing paints over earlier, so the grid and labels stay on top of the context.
+            Drawing.DrawInitialImage(gr, UsersXPermissionsBO.up_Action)
+            Drawing.DrawContext(gr, currentWS, UsersXPermissionsBO.up_Restriction)
+            Drawing.DrawGrid(gr)
+            Drawing.DrawLabels(gr, Font)
+        End Using
         Drawing.SetImageOnPictureBox(picContext, theBMP)
     End Sub
 
