@@ -406,13 +406,14 @@ Public Class Drawing
   Public Shared Sub SetImageOnPictureBox(ByVal Box As PictureBox, ByVal Img As Image)
 
     Dim bm As New Bitmap(Box.Width, Box.Height)
-    Dim g As Graphics = Graphics.FromImage(bm)
-    ' Centres the image, truncating odd halves. A 300x120 box and a 285x110 image give (7, 5). An
-    ' image larger than the box gets a negative offset and is cropped equally on each side.
-    Dim p As New Point(Convert.ToInt32(Math.Truncate((Box.Width - Img.Width) / 2)), Convert.ToInt32(Math.Truncate((Box.Height - Img.Height) / 2)))
+    Using g As Graphics = Graphics.FromImage(bm)
+      ' Centres the image, truncating odd halves. A 300x120 box and a 285x110 image give (7, 5). An
+      ' image larger than the box gets a negative offset and is cropped equally on each side.
+      Dim p As New Point(Convert.ToInt32(Math.Truncate((Box.Width - Img.Width) / 2)), Convert.ToInt32(Math.Truncate((Box.Height - Img.Height) / 2)))
 
-    g.Clear(color.Transparent)
-    g.DrawImage(Img, p)
+      g.Clear(color.Transparent)
+      g.DrawImage(Img, p)
+    End Using
     Box.Image = bm
 
   End Sub
