@@ -1,4 +1,4 @@
-''' <summary>Jobs 13, 21-25 and 28-31: the user and role editors and their copy dialogs, driven through their own
+''' <summary>The user and role editors and their copy dialogs, driven through their own
 ''' controls as the security window opens them, on a database of their own.</summary>
 <Collection(TestDatabase.Collection)>
 Public Class EditorTests
@@ -99,7 +99,7 @@ Public Class EditorTests
         Return If(_Db.Execute("SELECT group_concat(r, ' ') FROM (" & Sql & ")"), String.Empty).ToString()
     End Function
 
-    ' Job 21 (with 22-24), from the security window's tool bar: a new user with his names, login and password, two
+    ' From the security window's tool bar: a new user with his names, login and password, two
     ' roles and one permission of his own (blocked) is saved and signs in holding exactly his roles' permissions
     ' with his own in their place.
     <Fact>
@@ -117,7 +117,7 @@ Public Class EditorTests
                      {"Orders.View", "Orders.Edit", "Print", "Export"}.Select(Function(k) SecurityBasics.CurrentUser.GetPermission(k).Action).ToArray())
     End Sub
 
-    ' Job 22: the account's names and options are saved; "cannot change password" sets "never expires" and clears
+    ' The account's names and options are saved; "cannot change password" sets "never expires" and clears
     ' "must change", locking both; the deactivation date and the session timeout follow their boxes; saving an
     ' administrator and an inactive account is audited, between the security window's opening and its audit of the
     ' change. The user is opened by a double click in the window.
@@ -160,7 +160,7 @@ Public Class EditorTests
         Assert.Equal(New List(Of SecurityAuditAction) From {SecurityAuditAction.ApplicationOpened, SecurityAuditAction.Authenticated, SecurityAuditAction.AccountInactiveSetOn, SecurityAuditAction.UserModified}, audits)
     End Sub
 
-    ' Job 23: unchecking a role removes the user from it, checking one adds him.
+    ' Unchecking a role removes the user from it, checking one adds him.
     <Fact>
     Public Sub RolesCheckedAndUncheckedAreSaved()
         Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
@@ -173,7 +173,7 @@ Public Class EditorTests
         Assert.Equal(omar.us_pk & ":2", Rows("SELECT ur_us_pk || ':' || ur_rl_pk AS r FROM SFSUsersXRoles"))
     End Sub
 
-    ' Job 24: checking a category overrides each permission in it (granted); an action chosen on the category
+    ' Checking a category overrides each permission in it (granted); an action chosen on the category
     ' goes to each, read-only stored as blocked where the permission forbids it, whose own list then offers no
     ' read-only; a restriction set chosen on a permission is kept with it.
     <Fact>
@@ -192,7 +192,7 @@ Public Class EditorTests
         Assert.Equal("3:0:1 4:1:0", Rows("SELECT up_pm_pk || ':' || up_Action || ':' || up_Restriction AS r FROM SFSUsersXPermissions ORDER BY up_pm_pk"))
     End Sub
 
-    ' Job 22's checks: a login name already in use and an empty last name are refused, each with its text in the
+    ' The editor's checks: a login name already in use and an empty last name are refused, each with its text in the
     ' alert and its mark at the box; the editor stays open and Cancel drops the changes.
     <Fact>
     Public Sub DuplicateLoginAndEmptyRequiredFieldAreRefused()
@@ -216,7 +216,7 @@ Public Class EditorTests
         Assert.Equal("1", Rows("SELECT count(*) AS r FROM SFSUsers"))
     End Sub
 
-    ' Job 22, on opening: a user whose stored data fails its check is not edited: the editor says so and closes.
+    ' On opening: a user whose stored data fails its check is not edited: the editor says so and closes.
     <Fact>
     Public Sub CorruptedUserIsNotOpened()
         UserTests.SaveNewUser("omar", "Kx9#mPq2")
@@ -228,7 +228,7 @@ Public Class EditorTests
         Assert.Equal(LoginTests.Text("SFSM_PasswordAuthenticationFailed"), message)
     End Sub
 
-    ' Job 13: the host's ValidateCallback gets the editor's business objects and its False keeps the user or role
+    ' The host's ValidateCallback gets the editor's business objects and its False keeps the user or role
     ' unsaved and the editor open; the extended-information link hands the user's key to the host.
     <Fact>
     Public Sub HostCallbacksVetoSavesAndGetTheUser()
@@ -270,7 +270,7 @@ Public Class EditorTests
         Assert.Equal("", Rows("SELECT ur_pk AS r FROM SFSUsersXRoles"))
     End Sub
 
-    ' Jobs 28 and 30, from the security window's tool bar: a new role with a granted permission, a category chosen
+    ' From the security window's tool bar: a new role with a granted permission, a category chosen
     ' read-only (stored blocked for the permission that forbids it) and a restriction set on one permission is
     ' saved with them.
     <Fact>
@@ -289,7 +289,7 @@ Public Class EditorTests
         Assert.Equal("1:2:0 3:0:0 4:1:1", Rows("SELECT rp_pm_pk || ':' || rp_Action || ':' || rp_Restriction AS r FROM SFSRolesXPermissions WHERE rp_rl_pk = 3 ORDER BY rp_pm_pk"))
     End Sub
 
-    ' Job 29: a role renamed to another role's name is refused with its text; renamed anew it is saved, and
+    ' A role renamed to another role's name is refused with its text; renamed anew it is saved, and
     ' unchecking a permission takes it from the role.
     <Fact>
     Public Sub EditedRoleIsSavedUnlessItsNameIsTaken()
@@ -325,7 +325,7 @@ Public Class EditorTests
         Assert.True(DialogCloser.Find(Of Button)(Dialog, "cmdOK").Enabled)
     End Sub
 
-    ' Job 25, from the security window's tree menu: a user's options, roles and own permissions are copied to a new
+    ' From the security window's tree menu: a user's options, roles and own permissions are copied to a new
     ' user (with his own names, login and password) and to an existing one picked by name, whose own roles and
     ' permissions they replace.
     <Fact>
@@ -361,7 +361,7 @@ Public Class EditorTests
         Assert.Equal(Login.LoginResult.Success, Login.AuthenticateUser("lena", "Wq7$zLr4", "", Nothing))
     End Sub
 
-    ' Job 31, from the security window's tree menu: a role's permissions are copied to a new role and to an existing
+    ' From the security window's tree menu: a role's permissions are copied to a new role and to an existing
     ' one (replacing its own), where a copied permission that forbids read-only is offered no read-only and is
     ' stored blocked when its category is made read-only.
     <Fact>

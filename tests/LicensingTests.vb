@@ -34,7 +34,7 @@ Public Class LicensingTests
         _Url = Fixture.Server.Url
     End Sub
 
-    ' Job 46: with no licence every value reads as the caller's default, and nothing throws; so too with
+    ' With no licence every value reads as the caller's default, and nothing throws; so too with
     ' licence bytes that are no assembly, or a licence path where there is no file.
     <Fact>
     Public Sub WithoutLicenceEveryValueIsTheDefault()
@@ -58,7 +58,7 @@ Public Class LicensingTests
         End Try
     End Sub
 
-    ' Job 47: the "not activated" window opens in each style; its links close it ("Activate Now!" first tries
+    ' The "not activated" window opens in each style; its links close it ("Activate Now!" first tries
     ' to start the activator, which is not installed here).
     <Fact>
     Public Sub NotActivatedWindowOpensInEachStyleAndItsLinksCloseIt()
@@ -104,7 +104,7 @@ Public Class LicensingTests
 
     End Class
 
-    ' Job 48: the licence file lies under the registry's InstallPath, else under the relative default.
+    ' The licence file lies under the registry's InstallPath, else under the relative default.
     <Fact>
     Public Sub LicencePathComesFromTheRegistry()
         Assert.Equal("License\VelmeNex License.dll", LicenseInfo.GetZennoRiaLicensePath())
@@ -116,7 +116,7 @@ Public Class LicensingTests
         End Try
     End Sub
 
-    ' Job 49: discovery finds a live server (and none on a port where nothing listens); the status and the
+    ' Discovery finds a live server (and none on a port where nothing listens); the status and the
     ' server check are refused; the test handler echoes what it could not read.
     <Fact>
     Public Sub ServerIsFoundAndRefusesStatus()
@@ -129,7 +129,7 @@ Public Class LicensingTests
         Assert.Equal("1|Request not understood: This is a test message...", ActivationClient.ContactTestHandler())
     End Sub
 
-    ' Job 50, items: the server knows no site and no account. An item equals another with the same fields only.
+    ' Items: the server knows no site and no account. An item equals another with the same fields only.
     <Fact>
     Public Sub NoItemsAreActivatable()
         Assert.Empty(ActivationClient.GetActivatableItemsBySite(7, "S-1", Mac, "PC", _Url & "ClientHandler.ashx"))
@@ -141,7 +141,7 @@ Public Class LicensingTests
         Assert.False(item.Equals(New ActivationClient.ActivatableItem("Site", "Other site", True, 7)))
     End Sub
 
-    ' Job 50, activation: no licence is issued, by account or by site.
+    ' Activation: no licence is issued, by account or by site.
     <Fact>
     Public Sub ActivationIsRefused()
         Dim items As New List(Of ActivationClient.ActivatableItem) From {New ActivationClient.ActivatableItem("Site", "Main site", True, 7)}
@@ -151,13 +151,12 @@ Public Class LicensingTests
         Assert.Equal("The requested site could not be located", refusal.Message)
     End Sub
 
-    ' Job 51
     <Fact>
     Public Sub DeactivationIsRefused()
         Assert.Equal("Could not deactivate.", Assert.Throws(Of Exception)(Sub() ActivationClient.RequestDeactivation()).Message)
     End Sub
 
-    ' Job 52: a provider call sends its request type and comes back Failed with the server's text; a server that
+    ' A provider call sends its request type and comes back Failed with the server's text; a server that
     ' cannot be reached gives Failed with the error.
     <Fact>
     Public Sub ProviderCallsFailWithTheServersRefusal()

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1, 2, 5 and 6: signing in through the login dialog (Login.ShowLoginAndAuthUser), driven through its own
+''' <summary>Signing in through the login dialog (Login.ShowLoginAndAuthUser), driven through its own
 ''' controls, on a database of its own.</summary>
 <Collection(TestDatabase.Collection)>
 Public Class LoginTests
@@ -104,7 +104,7 @@ Public Class LoginTests
         Assert.Equal(SecurityAuditAction.UserDeactivated, Assert.Single(audits))
     End Sub
 
-    ' Job 5: the prompt's type must be a form (or ILoginFormExtended) that implements ILoginForm; a factory, when set,
+    ' The prompt's type must be a form (or ILoginFormExtended) that implements ILoginForm; a factory, when set,
     ' makes the prompt in the type's place.
     <Fact>
     Public Sub PromptComesFromTheFactoryAndItsTypeMustBeALoginForm()
@@ -129,7 +129,7 @@ Public Class LoginTests
         Assert.Same(made, shown)
     End Sub
 
-    ' Job 6: while the prompt is open IsLoginFormShown says so, and KillLoginForm closes it even where Exit is not
+    ' While the prompt is open IsLoginFormShown says so, and KillLoginForm closes it even where Exit is not
     ' allowed: the sign-in ends without a user, and the prompt it made is disposed.
     <Fact>
     Public Sub KilledPromptClosesWithoutAUser()

@@ -1,4 +1,4 @@
-''' <summary>Job 7: a user changes his own password in the password-change dialog (Login.ShowPasswordChangeForm),
+''' <summary>A user changes his own password in the password-change dialog (Login.ShowPasswordChangeForm),
 ''' driven through its own controls, on a database of its own.</summary>
 <Collection(TestDatabase.Collection)>
 Public Class PasswordChangeTests

@@ -1,4 +1,4 @@
-''' <summary>Jobs 37-40: restriction sets added, edited and copied in RestrictionEditor as SecurityDialog opens it, their
+''' <summary>Restriction sets added, edited and copied in RestrictionEditor as SecurityDialog opens it, their
 ''' items in RestrictionItemEditor, both driven through their own controls; the weekly picture Drawing paints; a set in
 ''' force for a signed-in user. On a database of their own.</summary>
 <Collection(TestDatabase.Collection)>
@@ -91,7 +91,7 @@ Public Class RestrictionTests
         Return KeyOf(Name)
     End Function
 
-    ' Job 38: a new set gets a name, a description and two items: the defaults (Monday to Friday, 08:00-17:00, blocked)
+    ' A new set gets a name, a description and two items: the defaults (Monday to Friday, 08:00-17:00, blocked)
     ' with an empty workstation, kept as "*", and Saturday from 09:00 to midnight on the wildcard workstation "LAB-*", granted.
     ' The list shows both; Save stores the set and its items under its new key.
     <Fact>
@@ -112,7 +112,7 @@ Public Class RestrictionTests
         Assert.Equal("62 480-1020 * 0; 64 540-1440 LAB-* 2", Stored(pk))
     End Sub
 
-    ' Job 39: the stored set opens with its name and items; a read-only item that ends at midnight reopens showing 00:00
+    ' The stored set opens with its name and items; a read-only item that ends at midnight reopens showing 00:00
     ' and its action, and gets another workstation; another item is deleted; the set is renamed. Save stores all of it.
     <Fact>
     Public Sub EditedSetStoresItsChanges()
@@ -142,7 +142,7 @@ Public Class RestrictionTests
         Assert.Equal("62 1080-1440 PC-? 1", Stored(pk))
     End Sub
 
-    ' Job 40: a copy opens with the source's items and no name; saved under a name of its own it is a new set with
+    ' A copy opens with the source's items and no name; saved under a name of its own it is a new set with
     ' copies of the items, and the source keeps its own.
     <Fact>
     Public Sub CopiedSetIsANewSetWithCopiesOfTheItems()
@@ -230,7 +230,7 @@ Public Class RestrictionTests
         Assert.Equal(1L, _Db.Execute("SELECT COUNT(*) FROM SFSRestrictions"))
     End Sub
 
-    ' Job 37 (the picture): the editor paints the stored items of the chosen workstation in their action's colour on
+    ' The picture: the editor paints the stored items of the chosen workstation in their action's colour on
     ' their day rows (Sunday first) across the 24 hours; other workstations' items are not painted.
     <Fact>
     Public Sub WeeklyPictureShowsTheChosenWorkstationsItems()

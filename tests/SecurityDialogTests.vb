@@ -1,4 +1,4 @@
-''' <summary>Jobs 12, 17-20, 26, 27, 32-37, 41-45: the security editor (SecurityDialog) in runtime mode and in design-time
+''' <summary>The security editor (SecurityDialog) in runtime mode and in design-time
 ''' mode, driven through its own tree, list, tool bar, menus and buttons under Xvfb, on a database of its own.</summary>
 <Collection(TestDatabase.Collection)>
 Public Class SecurityDialogTests
@@ -105,7 +105,7 @@ Public Class SecurityDialogTests
         Return raised
     End Function
 
-    ' Job 12 and 17: the runtime editor opens (audited) on All Users; each base node and category shows its list with
+    ' The runtime editor opens (audited) on All Users; each base node and category shows its list with
     ' its count, a picked row becomes the current item, and the design-time commands are hidden.
     <Fact>
     Public Sub RuntimeEditorOpensOnAllUsersAndListsEachBranch()
@@ -134,7 +134,7 @@ Public Class SecurityDialogTests
         Assert.False(MenuItem("cmType_PermissionCopyKey").Available)
     End Sub
 
-    ' Job 18: Hide Inactive (checked at first) hides the inactive user in the tree and the list; unchecking it shows
+    ' Hide Inactive (checked at first) hides the inactive user in the tree and the list; unchecking it shows
     ' him, and the two menu items follow the tool bar button.
     <Fact>
     Public Sub HideInactiveUsersTogglesThemInTreeAndList()
@@ -152,7 +152,7 @@ Public Class SecurityDialogTests
         Assert.Equal({"Tester, alice [User]", "Tester, bob [User]", "Tester, dave [User Admin]"}, Rows(1))
     End Sub
 
-    ' Job 19: a user's details, roles and permissions: inherited ones take the highest action of the user's roles
+    ' A user's details, roles and permissions: inherited ones take the highest action of the user's roles
     ' (alice's Orders.Edit: blocked, granted, read-only in her three roles), an override replaces the inherited entry in
     ' the combined branch, also where the host gives the key and its category texts of their own (bob's Reports.Run).
     <Fact>
@@ -175,7 +175,7 @@ Public Class SecurityDialogTests
         Assert.Equal("3/0/0", StatusText("ssUserPermissions", "lblUserPermissionGranted", "lblUserPermissionsDenied", "lblUserPermissionsReadOnly"))
     End Sub
 
-    ' Job 27: a role's description ("---" for none) and auditing, its permissions by category with their counts, and
+    ' A role's description ("---" for none) and auditing, its permissions by category with their counts, and
     ' its users with the administrator's image.
     <Fact>
     Public Sub RolePaneShowsPermissionsAndUsers()
@@ -192,7 +192,7 @@ Public Class SecurityDialogTests
         Assert.Equal({"Tester, alice [User]"}, Nodes("tvRolesUsers"))
     End Sub
 
-    ' Job 33: a permission's roles with their actions, and its users, one node each with the highest action of their
+    ' A permission's roles with their actions, and its users, one node each with the highest action of their
     ' roles (alice and bob are in several) and a user's override first under him; counts by action.
     <Fact>
     Public Sub PermissionPaneShowsItsRolesAndUsers()
@@ -213,7 +213,7 @@ Public Class SecurityDialogTests
                       "Tester, alice [Blocked]", "  " & role & "Managers [Blocked]", "Tester, dave [Blocked]", "  " & role & "Managers [Blocked]"}, Nodes("tvPermissionsUsers"))
     End Sub
 
-    ' Job 37: a restriction set's workstations ("*" added) and weekly picture, the role and user permissions that use
+    ' A restriction set's workstations ("*" added) and weekly picture, the role and user permissions that use
     ' it; a user whose data is corrupted shows the corrupted-user image there.
     <Fact>
     Public Sub RestrictionPaneShowsWorkstationsPictureAndWhoUsesIt()
@@ -234,7 +234,7 @@ Public Class SecurityDialogTests
         Assert.True(Find(Of TreeView)("tvRestrictionUsers").ImageList.Images.ContainsKey("User Bad"))
     End Sub
 
-    ' Job 20 and 26: a user whose data does not decrypt shows as corrupted, with only Delete enabled; Delete is hidden
+    ' A user whose data does not decrypt shows as corrupted, with only Delete enabled; Delete is hidden
     ' at run time, and a design-time editor deletes him with his roles.
     <Fact>
     Public Sub CorruptedUserIsRecognisedAndDeletedInDesignTime()
@@ -259,7 +259,7 @@ Public Class SecurityDialogTests
         Assert.Empty(Find(Of TreeView)("tvType").Nodes(1).Nodes)
     End Sub
 
-    ' Job 32 and 41: Delete on a selected role or restriction set asks first; No keeps it, Yes removes it from the
+    ' Delete on a selected role or restriction set asks first; No keeps it, Yes removes it from the
     ' database and the tree, a set with its items, and the permissions that named the set are left without one.
     <Fact>
     Public Sub DeletingARoleOrARestrictionSetRemovesIt()
@@ -278,7 +278,7 @@ Public Class SecurityDialogTests
         Assert.Empty(Find(Of TreeView)("tvType").Nodes(4).Nodes)
     End Sub
 
-    ' Job 38, from the Restriction Sets node: the set added there is listed at once and selected.
+    ' From the Restriction Sets node: the set added there is listed at once and selected.
     <Fact>
     Public Sub AddedRestrictionSetIsListedAtOnce()
         Open(New SecurityDialog())
@@ -292,7 +292,7 @@ Public Class SecurityDialogTests
         Assert.True(Find(Of ListView)("lvDetail").Items(0).Selected)
     End Sub
 
-    ' Job 42: Edit, change, Save stores the preferences and publishes them (audited); Cancel after a change shows and
+    ' Edit, change, Save stores the preferences and publishes them (audited); Cancel after a change shows and
     ' leaves the stored ones.
     <Fact>
     Public Sub PreferencesAreEditedSavedAndCancelled()
@@ -318,7 +318,7 @@ Public Class SecurityDialogTests
         Assert.True(Find(Of Button)("cmdPrefsEdit").Enabled)
     End Sub
 
-    ' Job 44 and 45: Exit asks first (No stays, Yes closes with OK); F1 asks the host for the overview help topic.
+    ' Exit asks first (No stays, Yes closes with OK); F1 asks the host for the overview help topic.
     <Fact>
     Public Sub ExitAsksFirstAndF1RequestsHelp()
         Open(New SecurityDialog())
@@ -356,7 +356,7 @@ Public Class SecurityDialogTests
                                                End Function))
     End Sub
 
-    ' Job 12 (design time), 34 and 43: the project's editor shows the permission commands; New, Edit and Copy open the
+    ' In design time the project's editor shows the permission commands; New, Edit and Copy open the
     ' host's editor with the project, the permission (-1 for a new one), the category and the copy flag, and the saved
     ' permission shows in the tree, a new category with it; Project Properties calls the host with the project.
     <Fact>
@@ -401,7 +401,7 @@ Public Class SecurityDialogTests
         Assert.Equal({"Cash [Permission Category]", "  Till.Close [Permission]", "  Till.Count [Permission]"}, Nodes("tvType", Find(Of TreeView)("tvType").Nodes(3)).Take(3))
     End Sub
 
-    ' Job 35 and 36: in design time a permission's key is copied to the clipboard, a permission is deleted with its
+    ' In design time a permission's key is copied to the clipboard, a permission is deleted with its
     ' links to roles and users, and a whole category after its question is answered Yes.
     <Fact>
     Public Sub DesignTimeCopiesAKeyAndDeletesAPermissionAndACategory()

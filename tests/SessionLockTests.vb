@@ -1,4 +1,4 @@
-''' <summary>Jobs 8, 9 and 10: the session lock (SessionLock) on windows of the test's own, with input posted to the
+''' <summary>The session lock (SessionLock) on windows of the test's own, with input posted to the
 ''' message loop as the window system posts it and the login dialog answered as its user would.</summary>
 <Collection(TestDatabase.Collection)>
 Public Class SessionLockTests

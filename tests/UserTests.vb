@@ -94,7 +94,7 @@ Public Class UserTests
         Assert.Equal({String.Format(LoginTests.Text("SFST_PasswordMinCharacterLength"), 10)}, check("Ab1#Cd2$"))
     End Sub
 
-    ' Job 15: the users who hold a key with an action, by their own assignment or a role, and every active
+    ' The users who hold a key with an action, by their own assignment or a role, and every active
     ' administrator; a user's names by key (cached until a user is saved), the built-in users' and "unknown" for keys
     ' no user has.
     <Fact>
