@@ -242,13 +242,13 @@ Public Class Drawing
     Dim boxX As Integer
     Dim blocked As String = ZennoRia.UI.Localization.RetrieveTextValue("SFSTText - Blocked")
     Dim granted As String = ZennoRia.UI.Localization.RetrieveTextValue("SFSTText - Granted")
-    Dim readOnly1 As String = ZennoRia.UI.Localization.RetrieveTextValue("SFSTText - Read Only")
+    Dim [readOnly] As String = ZennoRia.UI.Localization.RetrieveTextValue("SFSTText - Read Only")
     Dim [default] As String = ZennoRia.UI.Localization.RetrieveTextValue("SFSTText - Default")
 
     If DrawDefault Then
-      labelLefts = GetLabelLefts(Canvas, New String() {granted, blocked, readOnly1, [default]}, FormFont, True)
+      labelLefts = GetLabelLefts(Canvas, New String() {granted, blocked, [readOnly], [default]}, FormFont, True)
     Else
-      labelLefts = GetLabelLefts(Canvas, New String() {granted, blocked, readOnly1}, FormFont, False)
+      labelLefts = GetLabelLefts(Canvas, New String() {granted, blocked, [readOnly]}, FormFont, False)
     End If
 
     ' Manually set the label depending on the iteration.
@@ -297,7 +297,7 @@ Public Class Drawing
     boxX = PictureLeft + labelLefts(2)
     Canvas.FillRectangle(New SolidBrush(PictureColorReadOnly), boxX, PictureHeight + PictureDayHeight + legendY, PictureHourWidth - 1, PictureHourWidth - 1)
     Canvas.DrawRectangle(Pens.Black, boxX, PictureHeight + PictureDayHeight + legendY, PictureHourWidth - 1, PictureHourWidth - 1)
-    Canvas.DrawString(readOnly1, absFont, Brushes.Black, boxX + PictureHourWidth + 1, PictureHeight + PictureDayHeight + legendY - 1)
+    Canvas.DrawString([readOnly], absFont, Brushes.Black, boxX + PictureHourWidth + 1, PictureHeight + PictureDayHeight + legendY - 1)
 
     If DrawDefault Then
       boxX = PictureLeft + labelLefts(3)

@@ -572,8 +572,8 @@ Public Class Login
     ''' <param name="AllowCancel">Used to determine whether the SFS login form is allowed to cancel.</param>
     Public Shared Function ShowLoginAndAuthUser(alreadyVisibleLoginForm As ILoginForm, AllowCancel As Boolean) As Boolean
         Dim _LoginForm As ILoginForm = alreadyVisibleLoginForm
-        Dim form1 As System.Windows.Forms.Form = Nothing
-        Dim form2 As ILoginFormExtended = Nothing
+        Dim windowsForm As System.Windows.Forms.Form = Nothing
+        Dim extendedForm As ILoginFormExtended = Nothing
         Dim dlgResult As System.Windows.Forms.DialogResult
 
         ' Critical section; we can't allow multiple threads in here at once.
@@ -593,14 +593,14 @@ Public Class Login
 
             ' The checks need to be in this order because some forms can implement both (Windows forms)
             ' and some can only implement one interface.
-            form1 = TryCast(_LoginForm, System.Windows.Forms.Form)
-            form2 = TryCast(_LoginForm, ILoginFormExtended)
+            windowsForm = TryCast(_LoginForm, System.Windows.Forms.Form)
+            extendedForm = TryCast(_LoginForm, ILoginFormExtended)
 
             ' Setup the login form.
-            If form1 IsNot Nothing Then
-                AddHandler form1.FormClosing, AddressOf LoginFormClosing
-            ElseIf form2 IsNot Nothing Then
-                AddHandler form2.FormClosing, AddressOf LoginFormClosing
+            If windowsForm IsNot Nothing Then
+                AddHandler windowsForm.FormClosing, AddressOf LoginFormClosing
+            ElseIf extendedForm IsNot Nothing Then
+                AddHandler extendedForm.FormClosing, AddressOf LoginFormClosing
             End If
 
             _LoginForm.AllowAppExit = AllowCancel
@@ -617,10 +617,10 @@ Public Class Login
             _IsLoginFormShown = True
         End SyncLock
 
-        If form1 IsNot Nothing Then
-            dlgResult = form1.ShowDialog()
-        ElseIf form2 IsNot Nothing Then
-            Dim tempResult = form2.ShowDialog()
+        If windowsForm IsNot Nothing Then
+            dlgResult = windowsForm.ShowDialog()
+        ElseIf extendedForm IsNot Nothing Then
+            Dim tempResult = extendedForm.ShowDialog()
 
             If tempResult.HasValue AndAlso tempResult.Value Then
                 dlgResult = System.Windows.Forms.DialogResult.OK
@@ -634,14 +634,14 @@ Public Class Login
 
             If _CurrentLoginForm Is _LoginForm Then
                 RemoveHandler _LoginForm.AttemptLogin, AddressOf AttemptLogin
-                If form1 IsNot Nothing Then
-                    RemoveHandler form1.FormClosing, AddressOf LoginFormClosing
+                If windowsForm IsNot Nothing Then
+                    RemoveHandler windowsForm.FormClosing, AddressOf LoginFormClosing
                     If alreadyVisibleLoginForm Is Nothing Then
                         If _LoginDelayTimer IsNot Nothing Then _LoginDelayTimer.Dispose()
-                        form1.Dispose()
+                        windowsForm.Dispose()
                     End If
-                ElseIf form2 IsNot Nothing Then
-                    RemoveHandler form2.FormClosing, AddressOf LoginFormClosing
+                ElseIf extendedForm IsNot Nothing Then
+                    RemoveHandler extendedForm.FormClosing, AddressOf LoginFormClosing
                 End If
             End If
 

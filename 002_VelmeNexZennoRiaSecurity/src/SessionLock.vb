@@ -295,8 +295,8 @@ Public NotInheritable Class SessionLock
 
                 'Copy the collection because collections automatically remove entries
                 'after a form is closed, even when the form is hidden.
-                For Each srfForm As Form In Application.OpenForms
-                    FormList.Add(srfForm)
+                For Each OpenForm As Form In Application.OpenForms
+                    FormList.Add(OpenForm)
                 Next
 
                 'Hide ALL open forms in the order they were opened
@@ -331,8 +331,8 @@ Public NotInheritable Class SessionLock
 
                 'Copy the collection because collections automatically remove entries
                 'after a form is closed, even when the form is hidden.
-                For Each sfrForm As Form In Application.OpenForms
-                    FormList.Add(sfrForm)
+                For Each OpenForm As Form In Application.OpenForms
+                    FormList.Add(OpenForm)
                 Next
 
                 'Loop through every open form (only from the copied list) by creation order.

@@ -88,9 +88,9 @@ Public Class TimeSpanEditor
         Set(ByVal NewValue As Long)
             ' True when the new ticks differ from the current ones, so assigning an equal value
             ' raises no event from this setter.
-            Dim OldValue As Boolean = Not (Me.Value.Equals(NewValue))
+            Dim Changed As Boolean = Not (Me.Value.Equals(NewValue))
             SetValue(NewValue)
-            If OldValue Then Me.OnValueChanged()
+            If Changed Then Me.OnValueChanged()
         End Set
     End Property
 
