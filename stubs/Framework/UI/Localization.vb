@@ -1,5 +1,5 @@
 ' Stand-in for the framework's text lookup: the class VelmeNex.ZennoRia.UI.Localization and the
-' module in namespace VelmeNex.ZennoRia.Localization (SecurityDialog.2.vb imports that namespace and
+' module in namespace VelmeNex.ZennoRia.Localization (SecurityDialog.ItemCommands.vb imports that namespace and
 ' calls RetrieveTextValue bare; with the namespace present, every "Localization.RetrieveTextValue" in
 ' the Security project binds to the module, so both entry points give the same text).
 ' The texts come from the embedded resource TextsResourceName of any loaded assembly (the Security
