@@ -3,7 +3,7 @@
 ' calls RetrieveTextValue bare; with the namespace present, every "Localization.RetrieveTextValue" in
 ' the Security project binds to the module, so both entry points give the same text).
 ' The texts come from the embedded resource TextsResourceName of any loaded assembly (the Security
-' project ships one, src/Texts/Texts.tsv; its first line says how it is written).
+' project ships one, Texts/Texts.tsv; its first line says how it is written).
 Namespace VelmeNex.ZennoRia.UI
 
     Public NotInheritable Class Localization
