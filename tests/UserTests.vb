@@ -61,6 +61,32 @@ Public Class UserTests
         Assert.Equal(Login.LoginResult.Failure, Login.AuthenticateUser("bob", "Kx9#mPq2", "", user))
     End Sub
 
+    ' A password may hold the separators of the user's record, "|" and ",": the user signs in with it and keeps his
+    ' flags, and after a change the history holds it whole, so it is refused when taken again.
+    <Fact>
+    Public Sub PasswordWithSeparatorsIsKeptWithTheFlagsAndInTheHistory()
+        Dim carol As BusinessObjects.SFSUsersBO = NewUser("carol", "Kx9|mP,q2")
+        carol.us_IsAdministrator = True
+        Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, carol.Save())
+        Dim user As BusinessObjects.SFSUsersBO = Nothing
+        Assert.Equal(Login.LoginResult.Success, Login.AuthenticateUser("carol", "Kx9|mP,q2", "", user))
+        Assert.True(user.us_IsAdministrator)
+
+        user.Edit()
+        user.IgnorePasswordMinAge = True
+        user.us_PasswordPlainText = "Zt5%vBn8"
+        user.us_ConfirmPassword = "Zt5%vBn8"
+        Assert.Equal(VelmeNex.ZennoRia.Data.SaveUndoResult.Success, user.Save())
+        user = New BusinessObjects.SFSUsersBO()
+        user.FillByUserName("carol")
+        user.Edit()
+        user.IgnorePasswordMinAge = True
+        user.us_PasswordPlainText = "Kx9|mP,q2"
+        user.us_ConfirmPassword = "Kx9|mP,q2"
+        user.CheckRulesOnRow(True)
+        Assert.Equal({String.Format(LoginTests.Text("SFST_NewPasswordInHistory"), 10)}, Broken(user))
+    End Sub
+
     ' The password-change dialog clears the password, calls Edit, takes the new one and its confirmation and
     ' calls CheckRulesOnRow(True): complexity, history, minimum age and minimum length each refuse with their
     ' text; a good password passes.

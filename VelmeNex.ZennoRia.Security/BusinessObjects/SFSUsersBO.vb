@@ -1127,8 +1127,11 @@ Partial Public Class SFSUsersBO
 
 		Private Sub ParseString(ByVal DataString As String)
 			Dim dataArray As String() = DataString.Split(New Char() {"|"c})
+			' A record that ends in the field "Base64" holds the password and the earlier passwords in Base64, so that
+			' they may contain "|" and ","; a record written before that holds them as typed.
+			Dim InBase64 As Boolean = dataArray(dataArray.Length - 1) = "Base64"
 
-			_PasswordPlainText = dataArray(0)
+			_PasswordPlainText = If(InBase64, FromBase64(dataArray(0)), dataArray(0))
 			_IsAdministrator = Boolean.Parse(dataArray(1))
 			_IsInactive = Boolean.Parse(dataArray(2))
 			_IsPasswordSetToNeverExpire = Boolean.Parse(dataArray(3))
@@ -1139,6 +1142,7 @@ Partial Public Class SFSUsersBO
 			_SessionTimeoutInterval = Long.Parse(dataArray(8))
 			_PasswordHistory = New List(Of String)()
 			_PasswordHistory.AddRange(dataArray(9).Split(New Char() {","c}))
+			If InBase64 Then _PasswordHistory = _PasswordHistory.ConvertAll(AddressOf FromBase64)
 			_Hash = dataArray(10)
 			_PasswordCreatedOn = Date.Parse(dataArray(11), System.Globalization.DateTimeFormatInfo.InvariantInfo)
 			_UseWindowsAuth = Boolean.Parse(dataArray(12))
@@ -1153,6 +1157,14 @@ Partial Public Class SFSUsersBO
 
 		End Sub
 
+		Private Shared Function ToBase64(ByVal Text As String) As String
+			Return Convert.ToBase64String(Encoding.UTF8.GetBytes(Text))
+		End Function
+
+		Private Shared Function FromBase64(ByVal Text As String) As String
+			Return Encoding.UTF8.GetString(Convert.FromBase64String(Text))
+		End Function
+
 		Public Sub RecreateHash()
 			_Hash = MD5Methods.CreateMD5HashHex(_UserName)
 		End Sub
@@ -1161,7 +1173,7 @@ Partial Public Class SFSUsersBO
 		Public Function ToEncryptedString() As String
 			Dim dataBuilder As New StringBuilder()
 
-			dataBuilder.Append(_PasswordPlainText)
+			dataBuilder.Append(ToBase64(_PasswordPlainText))
 			dataBuilder.Append("|"c)
 			dataBuilder.Append(_IsAdministrator.ToString)
 			dataBuilder.Append("|"c)
@@ -1180,7 +1192,7 @@ Partial Public Class SFSUsersBO
 			dataBuilder.Append(_SessionTimeoutInterval.ToString)
 			dataBuilder.Append("|"c)
 			For Each s As String In _PasswordHistory
-				dataBuilder.Append(s)
+				dataBuilder.Append(ToBase64(s))
 				dataBuilder.Append(","c)
 			Next
 			If _PasswordHistory.Count > 0 Then dataBuilder.Length = dataBuilder.Length - 1
@@ -1197,6 +1209,7 @@ Partial Public Class SFSUsersBO
 			dataBuilder.Append(_AlwaysAuditApp.ToString)
 			dataBuilder.Append("|"c)
 			dataBuilder.Append(_AlwaysAuditData.ToString)
+			dataBuilder.Append("|Base64")
 			Return _Cipher.Encrypt(dataBuilder.ToString)
 		End Function
 
