@@ -102,7 +102,7 @@ Partial Class TimeSpanEditor
         Me.nudSeconds.DecimalPlaces = 2
         Me.nudSeconds.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
         Me.nudSeconds.Location = New System.Drawing.Point(132, 16)
-        Me.nudSeconds.Maximum = New Decimal(New Integer() {59, 0, 0, 0})
+        Me.nudSeconds.Maximum = New Decimal(New Integer() {59999, 0, 0, 196608})
         Me.nudSeconds.Name = "nudSeconds"
         Me.nudSeconds.Size = New System.Drawing.Size(47, 20)
         Me.nudSeconds.TabIndex = 26

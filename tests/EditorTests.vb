@@ -118,9 +118,10 @@ Public Class EditorTests
     End Sub
 
     ' The account's names and options are saved; "cannot change password" sets "never expires" and clears
-    ' "must change", locking both; the deactivation date and the session timeout follow their boxes; saving an
-    ' administrator and an inactive account is audited, between the security window's opening and its audit of the
-    ' change. The user is opened by a double click in the window.
+    ' "must change", locking both; the deactivation date and the session timeout (to fractions of a second, which a
+    ' time span editor shows again) follow their boxes; saving an administrator and an inactive account is audited,
+    ' between the security window's opening and its audit of the change. The user is opened by a double click in the
+    ' window.
     <Fact>
     Public Sub EditedAccountIsSavedWithItsOptions()
         Dim omar As BusinessObjects.SFSUsersBO = UserTests.SaveNewUser("omar", "Kx9#mPq2")
@@ -144,6 +145,7 @@ Public Class EditorTests
             DialogCloser.Find(Of CheckBox)(form, "chkSessionTimout").Checked = True
             DialogCloser.Find(Of NumericUpDown)(form, "nudHours").Value = 1
             DialogCloser.Find(Of NumericUpDown)(form, "nudMinutes").Value = 45
+            DialogCloser.Find(Of NumericUpDown)(form, "nudSeconds").Value = 59.5D
             DialogCloser.Click(form, "cmdSave")
         End Sub))
         RemoveHandler SecurityBasics.SecurityAudit, audited
@@ -156,7 +158,10 @@ Public Class EditorTests
         Assert.True(saved.us_IsDeactivationTimeSet)
         Assert.Equal(deactivation, saved.us_DeactivationTime.Date)
         Assert.True(saved.us_IsSessionTimeoutSet)
-        Assert.Equal(New TimeSpan(1, 45, 0), TimeSpan.FromTicks(saved.us_SessionTimeoutInterval))
+        Assert.Equal(New TimeSpan(0, 1, 45, 59, 500), TimeSpan.FromTicks(saved.us_SessionTimeoutInterval))
+        Dim shown As New TimeSpanEditor()
+        shown.Value = saved.us_SessionTimeoutInterval
+        Assert.Equal(saved.us_SessionTimeoutInterval, shown.Value)
         Assert.Equal(New List(Of SecurityAuditAction) From {SecurityAuditAction.ApplicationOpened, SecurityAuditAction.Authenticated, SecurityAuditAction.AccountInactiveSetOn, SecurityAuditAction.UserModified}, audits)
     End Sub
 
