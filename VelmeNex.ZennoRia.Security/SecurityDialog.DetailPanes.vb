@@ -145,8 +145,6 @@ Partial Public Class SecurityDialog
 				ParentNode.Nodes.Add(ChildNode)
 			Loop While PermissionsBO.MoveNext
 		End If
-
-		PermissionsBO.Dispose()
 	End Sub
 
 	Private Sub LoadUserPermissionsOverridenChildren(ByVal ParentNode As TreeNode, ByVal Category As String, ByVal PermissionsBO As SFSPermissionsBO)
@@ -161,8 +159,6 @@ Partial Public Class SecurityDialog
 				AddNodeToDictionary(Category, PermissionsBO.pm_Key, ChildNode)
 			Loop While PermissionsBO.MoveNext
 		End If
-
-		PermissionsBO.Dispose()
 	End Sub
 
 	Private Sub LoadPermissionUsers()
